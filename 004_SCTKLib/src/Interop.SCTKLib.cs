@@ -29,6 +29,14 @@ namespace SCTKLib
     [ComImport, Guid("BC6CA137-0C5C-4850-AE73-5AB35BD1DB8A"), TypeLibType((short) 0x22), ClassInterface((short) 0), ComSourceInterfaces("SCTKLib._DSCTKEvents\0\0")]
     public class SCTKClass : _DSCTK, SCTK, _DSCTKEvents_Event
     {
+        [DispId(1)]
+        public virtual extern bool bLogAll { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(2)]
+        public virtual extern int nid { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(3)]
+        public virtual extern string logDirPath { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(4)]
+        public virtual extern bool bSaveSCTK { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
         /// <summary>
         /// PreserveSig means the int result is handed back as is and a failure code does not become
         /// a .NET exception, so every caller has to check the return value itself.
@@ -70,6 +78,14 @@ namespace SCTKLib
     [ComImport, Guid("33E89B69-C1E7-4001-A0D9-67ACC8310716"), InterfaceType((short) 2), TypeLibType((short) 0x1010)]
     public interface _DSCTK
     {
+        [DispId(1)]
+        bool bLogAll { get; set; }
+        [DispId(2)]
+        int nid { get; set; }
+        [DispId(3)]
+        string logDirPath { [return: MarshalAs(UnmanagedType.BStr)] get; [param: MarshalAs(UnmanagedType.BStr)] set; }
+        [DispId(4)]
+        bool bSaveSCTK { get; set; }
         [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall), DispId(5)]
         int CheckCertValidateByCRL([MarshalAs(UnmanagedType.Struct)] object certificate);
         [DispId(6), MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall)]
@@ -86,5 +102,29 @@ namespace SCTKLib
         int VerifyDataCredential([MarshalAs(UnmanagedType.Struct)] object credential, [MarshalAs(UnmanagedType.Struct)] object tbsData, [MarshalAs(UnmanagedType.Struct)] ref object subjectDN, [MarshalAs(UnmanagedType.Struct)] ref object CredTime);
         [DispId(12), MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall)]
         int GetCertFromICCard(short certNum, [MarshalAs(UnmanagedType.Struct)] ref object certificate, [MarshalAs(UnmanagedType.Struct)] ref object icCardID);
+    }
+
+    /// <summary>
+    /// The control's event (source) dispinterface; the control raises no events that this program handles.
+    /// </summary>
+    [ComImport, Guid("140AFF55-F62B-42C1-A042-D79E97494F4B"), InterfaceType((short) 2), TypeLibType((short) 0x1000)]
+    public interface _DSCTKEvents
+    {
+    }
+
+    /// <summary>
+    /// The coclass interface: the type that COM callers name when they create the control.
+    /// </summary>
+    [ComImport, Guid("33E89B69-C1E7-4001-A0D9-67ACC8310716"), CoClass(typeof(SCTKClass))]
+    public interface SCTK : _DSCTK
+    {
+    }
+
+    /// <summary>
+    /// The .NET event side of _DSCTKEvents; empty like its source interface.
+    /// </summary>
+    [ComVisible(false), TypeLibType((short) 0x10)]
+    public interface _DSCTKEvents_Event
+    {
     }
 }

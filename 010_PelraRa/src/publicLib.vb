@@ -198,7 +198,7 @@ Public Class publicLib
         ''取得系統Proxy
         CallWebServices_Proxy()
 
-        Dim objZip As New PelraRa.NvociWebService.NvociWebServiceService
+        Dim objZip As New CylaZa.LorradorWebService.LorradorWebServiceService
         objZip.Timeout = -1
         objZip.Url = GetRegistryWebServers()
 
@@ -351,7 +351,7 @@ Public Class publicLib
 
         Dim neworderitemJson As String = JsonConvert.SerializeObject(DtaList)
 
-        Dim objService As New PelraRa.NvociWebService.NvociWebServiceService()
+        Dim objService As New CylaZa.LorradorWebService.LorradorWebServiceService()
         objService.Timeout = -1
         objService.Url = GetRegistryWebServers()
 
@@ -406,7 +406,7 @@ Public Class publicLib
 
         Dim allJson As String = JsonConvert.SerializeObject(DtaList)
 
-        Dim objService As New PelraRa.NvociWebService.NvociWebServiceService()
+        Dim objService As New CylaZa.LorradorWebService.LorradorWebServiceService()
         objService.Timeout = -1
         objService.Url = GetRegistryWebServers()
 
@@ -470,7 +470,7 @@ Public Class publicLib
 
         Dim allJson As String = ""
 
-        Dim objService As New PelraRa.NvociWebService.NvociWebServiceService()
+        Dim objService As New CylaZa.LorradorWebService.LorradorWebServiceService()
 
         objService.Timeout = -1
         objService.Url = GetRegistryWebServers()
@@ -545,7 +545,7 @@ Public Class publicLib
 
             Dim allJson As String = JsonConvert.SerializeObject(DtaList)
 
-            Dim objService As New PelraRa.NvociWebService.NvociWebServiceService()
+            Dim objService As New CylaZa.LorradorWebService.LorradorWebServiceService()
 
             objService.Timeout = -1
             objService.Url = GetRegistryWebServers()
@@ -1083,7 +1083,7 @@ Public Class publicLib
 
             Dim allJson As String = JsonConvert.SerializeObject(DtaList)
 
-            Dim objService As New PelraRa.NvociWebService.NvociWebServiceService()
+            Dim objService As New CylaZa.LorradorWebService.LorradorWebServiceService()
             objService.Timeout = -1
             objService.Url = GetRegistryWebServers()
 
