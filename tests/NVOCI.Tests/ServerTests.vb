@@ -131,6 +131,19 @@ Public Class ServerTests
     End Sub
 
     <Fact>
+    Public Sub CountyList_ComesFromTheFixedCentralAddressThroughTheProxy()
+        Dim cRegistryLib As New CylaZa.RegistryLib
+        cRegistryLib.SetRegistry("203.0.113.55")
+        Dim sList As String
+        Using wc As New WebClient
+            sList = Encoding.Default.GetString(wc.DownloadData(New CylaZa.FirstSetup_Lib().GetDownloadPASUrl()))
+        End Using
+        Dim counties As String() = sList.Split(";"c)
+        Assert.Contains("7@臺中市@" & sHost, counties)
+        Assert.All(counties, Sub(c) Assert.Equal(3, c.Split("@"c).Length))
+    End Sub
+
+    <Fact>
     Public Sub LoginLock_RefusesASecondLoginUntilReleased()
         Dim cFirstSetup_Lib As New CylaZa.FirstSetup_Lib
         Assert.Equal("Y", cFirstSetup_Lib.SetJsonDataParam2("SetCLSCHECK_LOCKING_I", "1001", "B23456", st, msg))
