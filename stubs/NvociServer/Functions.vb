@@ -69,7 +69,7 @@ Public Module Store
     '查詢結果寫成 <F>.zip,內含 <F>.txt (JSON 陣列,Encoding.Default)
     Public Sub WriteDownload(ByVal sF As String, ByVal list As IEnumerable(Of JObject))
         Dim arr As New JArray(list.Select(AddressOf Functions.Clean))
-        Using zip As New ZipFile
+        Using zip As New ZipFile With {.AlternateEncoding = Encoding.Default, .AlternateEncodingUsage = ZipOption.AsNecessary}
             zip.AddEntry(sF & ".txt", Encoding.Default.GetBytes(arr.ToString(Formatting.None)))
             Dim ms As New MemoryStream
             zip.Save(ms)
@@ -81,7 +81,7 @@ Public Module Store
     Public Function ProgramUpdataZip() As Byte()
         Dim sDir As String = Path.Combine(Program.SeedDir, "ProgramUpdata")
         If Not Directory.Exists(sDir) Then sDir = Path.Combine(Path.GetDirectoryName(AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c, "\"c)), "..", "..", "ProgramUpdata")
-        Using zip As New ZipFile
+        Using zip As New ZipFile With {.AlternateEncoding = Encoding.Default, .AlternateEncodingUsage = ZipOption.AsNecessary}
             zip.AddDirectory(sDir, "")
             Dim ms As New MemoryStream
             zip.Save(ms)
