@@ -8,15 +8,6 @@ Partial Public Class frmnvociWork
     Inherits System.Windows.Forms.Form
 
     Dim SystemPath As String = Application.StartupPath
-    Public Property WorkUSERID As String
-    Public Property WorkUSERID_Name As String
-    Public Property WorkCLSUNI As String
-    Public Property CLSUNI_NAME As String
-    Public Property sVer As String
-    Public Property PAS_NAME As String
-    Public Property sPAS As String
-    Public Property AUTHORITY As String
-    Public Property sLonginType As String
 
     Public cQueryWork As New GarbeVia.QueryWork
     Public cPrintQueryWork As New GarbeVia.PrintQueryWork
@@ -25,8 +16,6 @@ Partial Public Class frmnvociWork
 
     Public APP_NAME As String = "營造業承攬工程申報系統"
     Public FirstSetDataBindings As Boolean = False
-    Public Property WorkCheckSeva As String = ""
-    Public Property old_WorkCheckSeva As String = ""
     Public WorkCheckSeva_Save As Boolean = False
     Public qCASENO As String = ""
     Public qCLSUNI As String = ""
@@ -37,7 +26,6 @@ Partial Public Class frmnvociWork
     Public qSENDED As String = ""
     Public qOP_USER As String = ""
     Public START_CLSDAT As String = ""
-    Public Property cd_CLS_CLIS As List(Of PelraRa.CLS_CLIS)
     Public cPrintQueryWorkDetails As New GarbeVia.PrintQueryWorkDetails
 
     Public Sub New()

@@ -187,15 +187,15 @@ Partial Public Class frmnvociWork
             sq_WorkList_T4 = "0"
             sError = "0"
             sq_WorkList_T1 = cWorkLib.GetDataFileName(EdtCASENO.Text) + "getClsWorkList_T_Print"
-            sq_WorklistRsp = cWorkLib.SetJsonDataParam2("getClsWorkList_T_Print", sq_WorkList_T1, EdtCASENO.Text, sstatus, smsg)
+            sq_WorklistRsp = cWorkLib.SetJsonDataParam2Result("getClsWorkList_T_Print", sq_WorkList_T1, EdtCASENO.Text, sstatus, smsg)
 
             sq_WorkList_T5 = cWorkLib.GetDataFileName(EdtCASENO.Text) + "getCLSWORKINDEXKEY_Q"
-            sq_WorklistRsp = cWorkLib.SetJsonDataParam2("getCLSWORKINDEXKEY_Q", sq_WorkList_T5, EdtCASENO.Text, sstatus, smsg)
+            sq_WorklistRsp = cWorkLib.SetJsonDataParam2Result("getCLSWORKINDEXKEY_Q", sq_WorkList_T5, EdtCASENO.Text, sstatus, smsg)
             sq_WorkList_T2 = cWorkLib.SetJsonDataParam1Result("getClsmon_Hist_Count", EdtCASENO.Text, sstatus, smsg)
             sq_WorkList_T3 = cWorkLib.SetJsonDataParam1Result("getClsWorkList_T_SENDED2", EdtCASENO.Text, sstatus, smsg)
             '改傳 房屋+case與timestamp作為檔名
             sq_WorkList_T4 = cWorkLib.GetDataFileName(EdtCASENO.Text) + "getClsmon_Hist_Q"
-            sq_WorklistRsp = cWorkLib.SetJsonDataParam2("getClsmon_Hist_Q", sq_WorkList_T4, EdtCASENO.Text, sstatus, smsg)
+            sq_WorklistRsp = cWorkLib.SetJsonDataParam2Result("getClsmon_Hist_Q", sq_WorkList_T4, EdtCASENO.Text, sstatus, smsg)
 
             If sstatus = "Y" Then
                 cWorkLib.CallZipText(sq_WorkList_T1)

@@ -46,11 +46,21 @@ Partial Public Class frmnvociWork
     Private DataStatusName As String                          '資料庫模式顯示好讀名稱
     Private DataStatus As DataType
 
+    Private Enum DataType As Integer
+        Delete = 0      '刪除
+        Updata = 1      '更新
+        Insert = 2      '新增
+        Clear = 3       '清除
+        Save = 4        '儲存
+        Query = 5       '查詢
+        othen = 6       '其他
+    End Enum
+
     Private sCLISNAME As String
 
     Public Property sLonginType As String                   '登入模式(工作分會/聯絡分會)
-    Public Property WorkCheckSeva As String                   '允許工作檢查分會
-    Public Property old_WorkCheckSeva As String                   '允許工作檢查分會
+    Public Property WorkCheckSeva As String = ""                   '允許工作檢查分會
+    Public Property old_WorkCheckSeva As String = ""                   '允許工作檢查分會
 
     ''' <summary>
     ''' An auto-property with no initializer stays Nothing until a caller assigns a list.

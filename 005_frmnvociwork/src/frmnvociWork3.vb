@@ -294,7 +294,7 @@ Partial Public Class frmnvociWork
                     If Not IsNumeric(edtcommence_date.Text) Then
                         RetError = "開工日期 : 輸入非數字資料"
                         edtcommence_date.Focus()
-                    ElseIf Not CheckInputCharType(edtcommence_date.Text) Then
+                    ElseIf Not cWorkLib.CheckInputCharType(edtcommence_date.Text) Then
                         RetError = "開工日期 : 輸入非數字資料含有全形數字資料"
                         edtcommence_date.Focus()
                     Else
@@ -324,7 +324,7 @@ Partial Public Class frmnvociWork
                     If Not IsNumeric(edtpre_complete_date.Text) Then
                         RetError = "預定竣工日期 : 輸入非數字資料"
                         edtpre_complete_date.Focus()
-                    ElseIf Not CheckInputCharType(edtpre_complete_date.Text) Then
+                    ElseIf Not cWorkLib.CheckInputCharType(edtpre_complete_date.Text) Then
                         RetError = "預定竣工日期 : 輸入非數字資料含有全形數字資料"
                         edtpre_complete_date.Focus()
                     Else
@@ -350,7 +350,7 @@ Partial Public Class frmnvociWork
                     If Not IsNumeric(EdtCOMPLETE_DATE.Text) Then
                         RetError = "實際竣工日期 : 輸入非數字資料"
                         EdtCOMPLETE_DATE.Focus()
-                    ElseIf Not CheckInputCharType(EdtCOMPLETE_DATE.Text) Then
+                    ElseIf Not cWorkLib.CheckInputCharType(EdtCOMPLETE_DATE.Text) Then
                         RetError = "實際竣工日期 : 輸入非數字資料含有全形數字資料"
                         EdtCOMPLETE_DATE.Focus()
                     Else
@@ -378,7 +378,7 @@ Partial Public Class frmnvociWork
                     If Not IsNumeric(EdtWORKPAGE.Text) Then
                         RetError = "承攬手冊頁數 : 輸入非數字資料"
                         EdtWORKPAGE.Focus()
-                    ElseIf Not CheckInputCharType(EdtWORKPAGE.Text) Then
+                    ElseIf Not cWorkLib.CheckInputCharType(EdtWORKPAGE.Text) Then
                         RetError = "承攬手冊頁數 : 輸入非數字資料含有全形數字資料"
                         EdtWORKPAGE.Focus()
                     End If
@@ -399,7 +399,7 @@ Partial Public Class frmnvociWork
                     If Not IsNumeric(EdtPRICE.Text) Then
                         RetError = "工程完工總價 : 輸入非數字資料"
                         EdtPRICE.Focus()
-                    ElseIf Not CheckInputCharType(EdtPRICE.Text) Then
+                    ElseIf Not cWorkLib.CheckInputCharType(EdtPRICE.Text) Then
                         RetError = "工程完工總價 : 輸入非數字資料含有全形數字資料"
                         EdtPRICE.Focus()
                     ElseIf EdtPRICE.Text.Equals("0") Then
@@ -414,7 +414,7 @@ Partial Public Class frmnvociWork
         If RetError.Equals("") Then
             ' An unknown registration number only shows a message box. RetError stays empty, so
             ' this on its own does not stop the save.
-            sCLISNAME = CStr(getCLISNAME(EdtCLSUNI.Text))
+            sCLISNAME = CStr(cWorkLib.getCLISNAME(EdtCLSUNI.Text))
             If sCLISNAME.Equals("") Then
                 MessageBox.Show("營造業登記證號  : 找不到您所登打的登記證號, 請確認是否有登打錯誤!!", APP_NAME, MessageBoxButtons.OK, MessageBoxIcon.Information)
             Else
@@ -477,7 +477,7 @@ Partial Public Class frmnvociWork
                     If Not IsNumeric(EdtWORKPAGE1.Text) Then
                         RetError = "表之附冊別 : 輸入非數字資料"
                         EdtWORKPAGE1.Focus()
-                    ElseIf Not CheckInputCharType(EdtWORKPAGE1.Text) Then
+                    ElseIf Not cWorkLib.CheckInputCharType(EdtWORKPAGE1.Text) Then
                         RetError = "表之附冊別 : 輸入非數字資料含有全形數字資料"
                         EdtWORKPAGE1.Focus()
                     End If
@@ -498,7 +498,7 @@ Partial Public Class frmnvociWork
                     If Not IsNumeric(edtsign_date.Text) Then
                         RetError = "簽約日期 : 輸入非數字資料"
                         edtsign_date.Focus()
-                    ElseIf Not CheckInputCharType(edtsign_date.Text) Then
+                    ElseIf Not cWorkLib.CheckInputCharType(edtsign_date.Text) Then
                         RetError = "簽約日期 : 輸入非數字資料含有全形數字資料"
                         edtsign_date.Focus()
                     Else
@@ -531,7 +531,7 @@ Partial Public Class frmnvociWork
                     If Not IsNumeric(edtmoney_a.Text) Then
                         RetError = "契約金額（A） : 輸入非數字資料"
                         edtmoney_a.Focus()
-                    ElseIf Not CheckInputCharType(edtmoney_a.Text) Then
+                    ElseIf Not cWorkLib.CheckInputCharType(edtmoney_a.Text) Then
                         RetError = "契約金額（A） : 輸入非數字資料含有全形數字資料"
                         edtmoney_a.Focus()
                     End If
