@@ -1,0 +1,77 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Text
+Imports Xunit
+
+Public Class WorkScreenFormsTests
+    ''' <summary>
+    ''' Every form of 005, 002 and 003 is constructed (InitializeComponent reads each image and icon
+    ''' from the form's resources); those whose Load makes no server call are also shown and closed.
+    ''' </summary>
+    <Fact>
+    Public Sub EveryFormOfTheWorkScreenIsMadeAndTheServerFreeOnesOpen()
+        Dim nature As New frmnvociwork.frmCLSNATURE
+        For i As Integer = 1 To 14
+            CallByName(nature, "Check" & i, CallType.Let, "0")
+        Next
+        Dim report As New FastReport.Report
+        report.Load(Path.Combine(Application.StartupPath, "fsrp", "CLSWORK_ANNEX.frx"))
+        Dim preview As New frmnvociwork.frmPreview With {.sreport = report}
+        Dim query As New frmnvociwork.frmQuery With {.cd_CLS_CLIS = New List(Of PelraRa.CLS_CLIS)}
+        Dim shown As Form() = {nature, preview, query, New frmnvociwork.frmPrint}
+        Dim made As Form() = {New frmnvociwork.frmnvociWork, New frmnvociwork.frmworklist, New frmnvociwork.frmIndexkey,
+                              New MELSATOR.frmMONEY, New CALSATIX.frmDECLARE}
+        Using dlg As New Dialogs
+            For Each frm As Form In shown
+                frm.Show()
+                Application.DoEvents()
+                Assert.True(frm.Visible, frm.Name)
+                frm.Close()
+            Next
+            Assert.Empty(dlg.Shown)
+        End Using
+        For Each frm As Form In made
+            Assert.NotNull(frm.Icon)
+            frm.Dispose()
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' frmPrint's 工程管理系統暨展期一覽及記錄表: the selected project of the list file goes through
+    ''' CLSWORK_ANNEX.frx into the preview.
+    ''' </summary>
+    <Fact>
+    Public Sub PrintScreen_PreviewsTheSelectedProjectThroughItsReportLayout()
+        Dim sDir As String = Path.Combine(Application.StartupPath, "TempQueryDownload")
+        Directory.CreateDirectory(sDir)
+        File.WriteAllText(Path.Combine(sDir, "annex_test.txt"),
+            "[{""CASENO"":""1130001"",""WORKNAME"":""第一工程"",""MONEY_A"":""1000""}," &
+            "{""CASENO"":""1130002"",""WORKNAME"":""第二工程"",""WORKAREA"":""台北市"",""MONEY_A"":""2500000"",""SIGN_DATE"":""1130315"",""COMPLETE_DATE"":""""}]",
+            Encoding.Default)
+        Dim grid As New DataGridView With {.ColumnCount = 1}
+        Dim frm As New frmnvociwork.frmPrint With {.PrintDataGridView = grid, .sDataFileName = "annex_test"}
+        Dim holder As New Form
+        holder.Controls.Add(grid)
+        holder.Show()
+        grid.Rows.Add(2)
+        grid.CurrentCell = grid.Rows(1).Cells(0)
+        Dim lines As New List(Of String)
+        Using dlg As New Dialogs
+            dlg.FormAnswer = Function(f As Form)
+                                 lines.AddRange(f.Controls.OfType(Of FastReport.Preview.PreviewControl)().Single().Items.Cast(Of String)())
+                                 Return DialogResult.OK
+                             End Function
+            GetType(frmnvociwork.frmPrint).GetMethod("Button4_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, {Nothing, EventArgs.Empty})
+            Assert.Empty(dlg.Shown)
+        End Using
+        frm.Close()
+        holder.Close()
+        Dim text As String = String.Join(vbLf, lines)
+        Assert.Contains("工程管理系統暨展期一覽及記錄表", text)
+        Assert.Contains("工程名稱：第二工程", text)
+        Assert.Contains("工程地點：台北市", text)
+        Assert.Contains("契約金額：2500000", text)
+        Assert.Contains("簽約日期：113年03月15日", text)
+        Assert.DoesNotContain("第一工程", text)
+    End Sub
+End Class
