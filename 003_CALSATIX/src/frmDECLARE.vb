@@ -115,9 +115,9 @@ Public Class frmDECLARE
                 errormsg = "結算日期  : 此欄位不可為空白"
                 EdtCLSDAT.Focus()
             Else
-                If Not cWorkLib.CheckInputCharType(EdtCLSTOTAL.Text) Then
+                If Not cWorkLib.CheckInputCharType(EdtCLSDAT.Text) Then
                     errormsg = "結算日期 : 輸入非數字資料含有全形數字資料"
-                    EdtCLSTOTAL.Focus()
+                    EdtCLSDAT.Focus()
                 End If
             End If
 

@@ -58,6 +58,7 @@ Partial Public Class frmnvociWork
                 frm.money_b = edtmoney_b.Text
                 frm.money_c = edtmoney_c.Text
                 frm.money_d = edtmoney_d.Text
+                frm.s_MON_HIST_ALL = EdtCLSYY.Text
                 frm.Owner = Me
                 frm.ShowDialog()
             Catch ex As Exception

@@ -342,7 +342,7 @@ Public Class frmworklist
         Label6.Text = money_a
         Label7.Text = money_b
         Label8.Text = money_c
-        Label9.Text = (money_a + s_MON_HIST_ALL) - money_b - money_c   '估驗使用=契約金額(A) - 非屬營造業營業範圍之承攬金額（B）  - 轉交金額（C）
+        Label9.Text = (CDbl(money_a) + CDbl(s_MON_HIST_ALL)) - money_b - money_c   '估驗使用=契約金額(A) - 非屬營造業營業範圍之承攬金額（B）  - 轉交金額（C）
 
         Me.Text = "營造業承攬工程估驗紀錄畫面" + "  營造廠名稱: " + CLSUNI_NAME
         GetQueryDataToDataGridView()

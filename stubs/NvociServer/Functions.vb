@@ -423,6 +423,8 @@ Public Module Functions
 
     '[F, CLSUNI, CLSYY, CLSTOTAL, CLSDAT, MOBILE, EMAIL, OP_USER]: 年度申報;勾選的案件改為送件中
     Private Function DeclareYear(ByVal sFunc As String, ByVal p As List(Of String)) As String
+        '申報畫面不送年度 (EdtCLSYY 為隱藏空白): 以結算日期 yyyMMdd 的年度為申報年度
+        If p(2) = "" AndAlso p(4).Length > 4 Then p(2) = p(4).Substring(0, p(4).Length - 4)
         If Rows("CLSVALUE", "CLSUNI", p(1)).Any(Function(r) S(r, "CLSYY") = p(2)) Then Return Answer("N", "違反唯一值: " & p(2) & " 年度已申報過")
         Dim cases As New List(Of JObject)
         If sFunc = "setCLSVALUE_T_I" Then
