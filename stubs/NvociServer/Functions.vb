@@ -202,9 +202,10 @@ Public Module Functions
                 If c Is Nothing Then Return Answer("N", "查無此案件", "")
                 Return Answer("Y", "", S(c, "SENDED"))
             Case "getCheckclsworklist_t_YY"
-                '去年已申報過的案件不可刪除
+                '去年已申報過的案件 (或其估驗明細的淨值申報年度為去年) 不可刪除
                 Dim sLastYear As String = (Date.Now.Year - 1912).ToString()
-                Return Answer("Y", "", If(Rows("CLSVALUE_T", "CASENO", p(0)).Any(Function(r) S(r, "CLSYY") = sLastYear), "1", "0"))
+                Return Answer("Y", "", If(Rows("CLSVALUE_T", "CASENO", p(0)).Any(Function(r) S(r, "CLSYY") = sLastYear) OrElse
+                                          Rows("CLSWORKLIST_T", "CASENO", p(0)).Any(Function(r) S(r, "CLSYY") = sLastYear), "1", "0"))
             Case "getCLSDAT"
                 Return Answer("Y", "", Program.Seed("filingPeriod").ToString())
             Case "getSTART_CLSDAT"
@@ -442,6 +443,9 @@ Public Module Functions
             Table("CLSVALUE_T").Add(New JObject(New JProperty("CASENO", S(c, "CASENO")), New JProperty("SEQNO", S(c, "SEQNO")),
                                                 New JProperty("CLSUNI", p(1)), New JProperty("CLSYY", p(2)), New JProperty("FINISHED", S(c, "FINISHED"))))
             c("SENDED") = "1"
+            For Each l As JObject In Rows("CLSWORKLIST_T", "CASENO", S(c, "CASENO")).Where(Function(x) S(x, "CLSYY") = "")
+                l("CLSYY") = p(2)
+            Next
         Next
         Dim dTotal As Double = Num(p(3))
         Table("CLSVALUE").Add(New JObject(New JProperty("CLSUNI", p(1)), New JProperty("CLSYY", p(2)), New JProperty("CLSSUN", NumText(dSun)),
