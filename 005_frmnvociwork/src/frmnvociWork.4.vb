@@ -266,18 +266,6 @@ Partial Public Class frmnvociWork
 
     End Sub
     Private Sub LinkLabel2_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
-        callBrowser(SystemPath + "\file\使用流程圖.html")
-    End Sub
-    ''' <summary>
-    ''' Opens an address or a file in the default browser. Mono's Process.Start on Linux finds xdg-open for an
-    ''' address or a document but never runs it (its shell-execute reports failure), so there xdg-open is started
-    ''' itself.
-    ''' </summary>
-    Sub callBrowser(ByVal sPath As String)
-        If Environment.OSVersion.Platform = PlatformID.Unix Then
-            Process.Start("xdg-open", """" + sPath.Replace("\", "/") + """")
-        Else
-            Process.Start(sPath)
-        End If
+        cWorkLib.CallBrowser(SystemPath + "\file\使用流程圖.html")
     End Sub
 End Class

@@ -191,7 +191,7 @@ Partial Public Class frmnvociWork
         Try
             Dim sPath As String = ""
             sPath = cWorkLib.GetuploadFormUrl & sTYPE & "/" & sindex_key & "?bmpas=" & sbmpas & "&op_user=" & sop_user & "&token=" & cWorkLib.GetToken
-            callBrowser(sPath)
+            cWorkLib.CallBrowser(sPath)
         Catch ex As Exception
             MessageBox.Show("呼叫附件上傳及瀏覽錯誤訊息 : " & ex.ToString, APP_NAME, MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try

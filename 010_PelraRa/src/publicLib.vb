@@ -1329,4 +1329,16 @@ Public Class publicLib
 
     End Function
 
+    ''' <summary>
+    ''' Opens an address or a file in the default browser. Mono's Process.Start on Linux finds xdg-open for an
+    ''' address or a document but never runs it (its shell-execute reports failure), so there xdg-open is started
+    ''' itself.
+    ''' </summary>
+    Public Sub CallBrowser(ByVal sPath As String)
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            System.Diagnostics.Process.Start("xdg-open", """" + sPath.Replace("\", "/") + """")
+        Else
+            System.Diagnostics.Process.Start(sPath)
+        End If
+    End Sub
 End Class
