@@ -162,8 +162,11 @@ Public Class ReportTests
                     Dim frm As frmnvociwork.frmPrint = CType(f, frmnvociwork.frmPrint)
                     If Prepare IsNot Nothing Then Prepare(frm)
                     f.BeginInvoke(New Action(Sub()
-                                                 ReportTests.Click(frm, Button)
-                                                 finished = True
+                                                 Try
+                                                     ReportTests.Click(frm, Button)
+                                                 Finally
+                                                     finished = True
+                                                 End Try
                                              End Sub))
                 ElseIf finished Then
                     Return DialogResult.Cancel
@@ -321,6 +324,26 @@ Public Class ReportTests
         Assert.Equal({"未開工"}, Column(run.Tables("CLSWORKINDEXKEY_Q"), "COMMENCE_DATE"))
         Assert.DoesNotContain("MONTYPE", run.Text)
         Assert.Contains("序號：1  估驗日期：113年03月  估驗金額：300000", run.Text)
+    End Sub
+
+    <Fact>
+    Public Sub AnnexReport_ShowsTheSelectedCaseOfTheList()
+        Dim run As New PrintRun With {.Button = "Button4", .Names = {"CLSWORK_ANNEX"}}
+        Dim sCaseNo As String
+        Using dlg As New Dialogs
+            sCaseNo = SaveCase("A12345", "展期工程", 1800000, 0, 0)
+            Dim frm As frmnvociwork.frmnvociWork = OpenWorkScreen("A12345", "甲營造有限公司")
+            SelectCase(frm, sCaseNo)
+            dlg.FormAnswer = AddressOf run.Answer
+            Ctl(Of Button)(frm, "ButPrint").PerformClick()
+            frm.Close()
+            Assert.Empty(dlg.Shown)
+        End Using
+        Dim a As DataRow = run.Tables("CLSWORK_ANNEX").Rows.Cast(Of DataRow).Single()
+        Assert.Equal({sCaseNo, "展期工程", "王定作", "113年03月01日", "114年12月31日", "1800000"},
+                     {a("案件編號").ToString(), a("工程名稱").ToString(), a("定作人").ToString(), a("開工日期").ToString(), a("預定竣工日期").ToString(), a("契約金額").ToString()})
+        Assert.Contains("工程管理系統暨展期一覽及記錄表", run.Text)
+        Assert.Contains("工程名稱：展期工程", run.Text)
     End Sub
 
     <Fact>
