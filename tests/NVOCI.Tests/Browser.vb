@@ -12,8 +12,10 @@ Public Class Browser
             Directory.CreateDirectory(sBin)
             File.WriteAllText(Path.Combine(sBin, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> """ & sOpened & """" & vbLf)
             Process.Start("chmod", "+x " & Path.Combine(sBin, "xdg-open")).WaitForExit()
-            Environment.SetEnvironmentVariable("PATH", sBin & ":" & Environment.GetEnvironmentVariable("PATH"))
         End If
+        '每次都放到最前面 (其他測試也可能在 PATH 前放了別的 xdg-open)
+        Dim others As IEnumerable(Of String) = Environment.GetEnvironmentVariable("PATH").Split(":"c).Where(Function(d) d <> sBin)
+        Environment.SetEnvironmentVariable("PATH", String.Join(":", {sBin}.Concat(others)))
         File.Delete(sOpened)
     End Sub
 
