@@ -658,9 +658,9 @@ Public Class frmnvocimain
         If cFirstSetup_Lib.GetRegistryWebServers.Equals("203.0.113.55") = False Then
             cRegistryLib.SetRegistry("203.0.113.55")
         End If
-        ' The transfer shows progress UI, gives up connecting after 500 ms and overwrites any
-        ' earlier copy.
-        My.Computer.Network.DownloadFile(cFirstSetup_Lib.GetDownloadPASUrl, SystemPath & "\temp\" & "DownloadPAS.txt", "", "", True, 500, True)
+        ' The transfer gives up connecting after 500 ms and overwrites any earlier copy. It shows no
+        ' progress UI: Mono's VB runtime cannot build its progress dialog (NullReferenceException).
+        My.Computer.Network.DownloadFile(cFirstSetup_Lib.GetDownloadPASUrl, SystemPath & "\temp\" & "DownloadPAS.txt", "", "", False, 500, True)
 
         '----------------------------------
         If File.Exists(SystemPath & "\temp\" & "DownloadPAS.txt") Then
