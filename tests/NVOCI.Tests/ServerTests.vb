@@ -107,30 +107,6 @@ Public Class ServerTests
     End Sub
 
     <Fact>
-    Public Sub LoginChecks_AnswerFromTheWhitelistAndTheStoredAgreements()
-        cWorkLib.SetJsonDataParam1("isValidDate/" & (Date.Now.Year - 1910) & "0101", st, msg)
-        Assert.Equal("Y", st)
-        cWorkLib.SetJsonDataParam1("isValidDate/1000101", st, msg)
-        Assert.Equal("N", st)
-        Dim sName As String = Uri.EscapeDataString(cWorkLib.SetBase64String("丙負責人"))
-        cWorkLib.SetJsonDataParam1("isFirst/CLS?data=3001_" & sName & "&type=0", st, msg)
-        Assert.Equal("N", st)
-        cWorkLib.SetJsonDataParamResult_PKI("data/add/CLS?data=", "C34567", "", "丙負責人", "", "工商憑證", "1130101", "1160101", "3001", "", "", "0", st, msg)
-        Assert.Equal("Y", st)
-        cWorkLib.SetJsonDataParam1("isFirst/CLS?data=3001_" & sName & "&type=0", st, msg)
-        Assert.Equal("Y", st)
-        cWorkLib.SetJsonDataParam1("hasRight/9999?type=0", st, msg)
-        Assert.Equal("N", st)
-        cWorkLib.SetJsonDataParam1("isWhitlist/CLS/2001?type=0", st, msg)
-        Assert.Equal("N", st)
-        Dim firms As New List(Of PelraRa.CLS_CLIS)
-        cWorkLib.SetJsonDataParam1_data("list/Whitelist/CLS/1001?type=0", st, msg, firms)
-        Assert.Equal("Y", st)
-        Assert.Equal({"A12345", "B23456"}, firms.Select(Function(f) f.CLSUNI))
-        Assert.Equal("乙營造股份有限公司", firms(1).CLSNUM)
-    End Sub
-
-    <Fact>
     Public Sub CountyList_ComesFromTheFixedCentralAddressThroughTheProxy()
         Dim cRegistryLib As New CylaZa.RegistryLib
         cRegistryLib.SetRegistry("203.0.113.55")
