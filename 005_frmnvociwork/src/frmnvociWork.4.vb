@@ -266,6 +266,6 @@ Partial Public Class frmnvociWork
 
     End Sub
     Private Sub LinkLabel2_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
-        Process.Start(SystemPath + "\file\使用流程圖.html")
+        cWorkLib.CallBrowser(SystemPath + "\file\使用流程圖.html")
     End Sub
 End Class
