@@ -391,7 +391,7 @@ Public Class frmnvocimain
                         ' The server's version text goes onto a single Shell command line, so
                         ' GetVersionArgument strips quotes, whitespace and control characters to
                         ' keep it as one VER= argument.
-                        Shell("NVOCIProgramUpdate.exe VER=" & GetVersionArgument(sver), AppWinStyle.NormalFocus)
+                        Shell("""" & Path.Combine(SystemPath, "NVOCIProgramUpdate.exe") & """ VER=" & GetVersionArgument(sver), AppWinStyle.NormalFocus)
                         ' After launching the updater this form closes, and the function still
                         ' returns True.
                         Flogin_Msg = 2
