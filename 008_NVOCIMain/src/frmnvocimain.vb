@@ -561,7 +561,7 @@ Public Class frmnvocimain
                             ' The authorization page opens only for a card that already has the
                             ' first-time agreement.
                             If sstatus.Equals("Y") Then
-                                System.Diagnostics.Process.Start("http://" & cWorkLib.GetRegistryWebServersName & "/login/setright?id=" & ffrmFistPromise.sCertSerialNnumber & "&type=" & sr0)
+                                cWorkLib.CallBrowser("http://" & cWorkLib.GetRegistryWebServersName & "/login/setright?id=" & ffrmFistPromise.sCertSerialNnumber & "&type=" & sr0)
                             Else
                                 MessageBox.Show("使用者名稱: " & ffrmFistPromise.sName & " ，尚未進行首次約定。請先登錄進行首次約定作業。", APP_NAME, MessageBoxButtons.OK, MessageBoxIcon.Information)
                             End If
@@ -742,6 +742,6 @@ Public Class frmnvocimain
     Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
         Dim sUrl As String = ""
         sUrl = "http://" & cWorkLib.GetRegistryWebServersName & "/clsvalue/hidform"
-        System.Diagnostics.Process.Start(sUrl)
+        cWorkLib.CallBrowser(sUrl)
     End Sub
 End Class

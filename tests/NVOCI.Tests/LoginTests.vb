@@ -1,6 +1,7 @@
 Imports System.IO
 Imports System.Reflection
 Imports Microsoft.Win32
+Imports Newtonsoft.Json.Linq
 Imports Xunit
 
 ''' <summary>
@@ -9,6 +10,7 @@ Imports Xunit
 ''' (http_proxy and NVOCI_PORT from tests/run) and a card the test makes (card.p12 beside the program).
 ''' </summary>
 Public Class LoginTests
+    Implements IDisposable
     Private ReadOnly sPort As String = If(Environment.GetEnvironmentVariable("NVOCI_PORT"), "18080")
     Private ReadOnly sCard As String = Path.Combine(Application.StartupPath, "card.p12")
     Private ReadOnly answered As New HashSet(Of Form)
@@ -78,15 +80,32 @@ Public Class LoginTests
         Ctl(Of Button)(f, "Button1").PerformClick()
     End Sub
 
-    ''' <summary>Answers the work screen: keeps what it was opened with, then closes it.</summary>
+    ''' <summary>Answers the work screen: keeps the firm it was opened for and the cases it lists, then closes it.</summary>
     Private Function WorkScreen(f As Form, opened As List(Of String)) As DialogResult
         If f.GetType().Name <> "frmnvociWork" Then Return DialogResult.None
         Return Once(f, Sub()
                            Dim w As Object = f
-                           opened.Add(w.WorkCLSUNI & " " & w.CLSUNI_NAME & " " & w.sLonginType)
+                           Dim cases As IEnumerable(Of String) = Ctl(Of DataGridView)(f, "DataGridView1").Rows.Cast(Of DataGridViewRow) _
+                               .Select(Function(r) CType(r.DataBoundItem, DataRowView)("案件編號").ToString())
+                           opened.Add(w.WorkCLSUNI & " " & w.CLSUNI_NAME & " " & w.sLonginType & " | " & String.Join(",", cases.OrderBy(Function(c) c)))
                            f.Close()
                        End Sub)
     End Function
+
+    ''' <summary>The case numbers the stand-in server holds for the firm.</summary>
+    Private Function StoredCases(sCLSUNI As String) As String
+        Using wc As New Net.WebClient
+            Dim rows As JArray = JArray.Parse(Text.Encoding.UTF8.GetString(wc.DownloadData("http://127.0.0.1:" & sPort & "/stub/store/CLSWORK_T")))
+            Return " | " & String.Join(",", rows.Where(Function(r) r("CLSUNI").ToString() = sCLSUNI).Select(Function(r) r("CASENO").ToString()).OrderBy(Function(c) c))
+        End Using
+    End Function
+
+    ''' <summary>Closed dialogs stay undisposed; Mono's finalizer cannot dispose a form that had an owner.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f As Form In answered
+            f.Dispose()
+        Next
+    End Sub
 
     ' ---- jobs ----
 
@@ -139,7 +158,7 @@ Public Class LoginTests
             Dim main As NVOCI_Main.frmnvocimain = Open()
             LogIn(main, "1234", bAgent)
             Assert.Empty(dlg.Shown)
-            Assert.Equal({sOpened}, opened)
+            Assert.Equal({sOpened & StoredCases("A12345")}, opened)
             Assert.True(main.IsDisposed)
         End Using
         Dim cRegistryLib As New CylaZa.RegistryLib
@@ -191,7 +210,7 @@ Public Class LoginTests
             Assert.Empty(opened)
             Assert.Empty(dlg.Shown)
             LogIn(main, "1234", False)
-            Assert.Equal({"C34567 丙營造有限公司 營造廠"}, opened)
+            Assert.Equal({"C34567 丙營造有限公司 營造廠" & StoredCases("C34567")}, opened)
         End Using
     End Sub
 
@@ -262,7 +281,6 @@ Public Class LoginTests
                              End Function
             For Each sTry As String In {"9999", "1234"}
                 sOld = sTry
-                answered.Clear()
                 Dim main As NVOCI_Main.frmnvocimain = Open()
                 Ctl(Of TextBox)(main, "EdtWorkUSERID").Text = "1001"
                 Ctl(Of TextBox)(main, "EdtWorkCLSUNI").Text = "C34567"
@@ -281,19 +299,7 @@ Public Class LoginTests
         Dim cRegistryLib As New CylaZa.RegistryLib
         cRegistryLib.SetRegistry_WebService("127.0.0.1:" & sPort)
         Dim sHost As String = "http://127.0.0.1:" & sPort
-        Dim addresses As String() = {sHost & "/login/setright?id=1001&type=0", sHost & "/clsvalue/hidform"}
-        ' Mono's Process.Start(url) first looks the address up as a program on PATH (its xdg-open branch
-        ' never runs the handler it finds): a "browser" placed at each address records that it was opened.
-        Dim sBin As String = Path.Combine(Path.GetTempPath(), "nvoci-browser-" & sPort)
-        Dim sOpened As String = Path.Combine(sBin, "opened.txt")
-        If Directory.Exists(sBin) Then Directory.Delete(sBin, True)
-        For Each sAddress As String In addresses
-            Dim sFile As String = Path.Combine(sBin, sAddress.Replace("//", "/"))
-            Directory.CreateDirectory(Path.GetDirectoryName(sFile))
-            File.WriteAllText(sFile, "#!/bin/sh" & vbLf & "echo """ & sAddress & """ >> """ & sOpened & """" & vbLf)
-            Process.Start(New ProcessStartInfo("chmod", "+x """ & sFile & """") With {.UseShellExecute = False}).WaitForExit()
-        Next
-        Environment.SetEnvironmentVariable("PATH", sBin & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Dim browser As New Browser
         Using dlg As New Dialogs
             Dim main As NVOCI_Main.frmnvocimain = Open()
             Ctl(Of TextBox)(main, "EdtPassWord").Text = "1234"
@@ -302,13 +308,7 @@ Public Class LoginTests
             Assert.Empty(dlg.Shown)
             main.Close()
         End Using
-        Dim lines As String() = {}
-        For i As Integer = 1 To 50
-            If File.Exists(sOpened) Then lines = File.ReadAllLines(sOpened)
-            If lines.Length >= 2 Then Exit For
-            Threading.Thread.Sleep(100)
-        Next
-        Assert.Equal(addresses.OrderBy(Function(s) s), lines.OrderBy(Function(s) s))
+        Assert.Equal({sHost & "/clsvalue/hidform", sHost & "/login/setright?id=1001&type=0"}, browser.Opened(2).OrderBy(Function(s) s))
     End Sub
 
     <Fact>
