@@ -109,27 +109,30 @@ Public Class LoginTests
 
     ' ---- jobs ----
 
-    <Fact>
-    Public Sub FirstStart_SavesTheProxyAndAsksForARestart()
+    <Theory>
+    <InlineData(True)>
+    <InlineData(False)>
+    Public Sub FirstStart_SavesTheProxyIfAnyAndAsksForARestart(bProxy As Boolean)
         Registry.CurrentUser.DeleteSubKeyTree("Software\Nvoci", False)
         Using dlg As New Dialogs
             Dim setupShown As Boolean = False
             dlg.FormAnswer = Function(f) Once(f, Sub()
                                                       setupShown = (f.GetType().Name = "frmnvociFirstSetup")
-                                                      Ctl(Of CheckBox)(f, "CheckBoxX1").Checked = False
-                                                      Ctl(Of TextBox)(f, "edtProxyServer").Text = "127.0.0.1"
-                                                      Ctl(Of TextBox)(f, "edtport").Text = sPort
+                                                      If bProxy Then
+                                                          Ctl(Of CheckBox)(f, "CheckBoxX1").Checked = False
+                                                          Ctl(Of TextBox)(f, "edtProxyServer").Text = "127.0.0.1"
+                                                          Ctl(Of TextBox)(f, "edtport").Text = sPort
+                                                      End If
                                                       ClickLater(f, "Button3")
                                                   End Sub)
             Dim main As NVOCI_Main.frmnvocimain = Open()
             Assert.True(setupShown)
-            Assert.Contains("是否已設定完成?", dlg.Shown)
-            Assert.Contains("請重新執行營造業承攬工程估驗管理系統!!", dlg.Shown)
+            Assert.Equal({"是否已設定完成?", "請重新執行營造業承攬工程估驗管理系統!!"}, dlg.Shown)
             Assert.True(main.IsDisposed)
         End Using
         Dim cProxy As New PelraRa.publicLib
-        Assert.Equal("127.0.0.1", cProxy.GetRegistry_ProxyIP())
-        Assert.Equal(sPort, cProxy.GetRegistry_ProxyPort())
+        Assert.Equal(If(bProxy, "127.0.0.1", "無ProxyIP"), cProxy.GetRegistry_ProxyIP())
+        Assert.Equal(If(bProxy, sPort, "無ProxyPort"), cProxy.GetRegistry_ProxyPort())
         Assert.False(New CylaZa.RegistryLib().CheckRegistry_City())
     End Sub
 
