@@ -125,7 +125,8 @@ Public Class LoginTests
                                                       End If
                                                       ClickLater(f, "Button3")
                                                   End Sub)
-            Dim main As NVOCI_Main.frmnvocimain = Open()
+            Dim main As New NVOCI_Main.frmnvocimain
+            Application.Run(main)
             Assert.True(setupShown)
             Assert.Equal({"是否已設定完成?", "請重新執行營造業承攬工程估驗管理系統!!"}, dlg.Shown)
             Assert.True(main.IsDisposed)
