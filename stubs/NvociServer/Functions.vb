@@ -22,6 +22,9 @@ Public Module Store
         For Each f As JObject In Program.Seed("firms")
             Passwords(f("ID").ToString()) = If(f("password"), "").ToString()
         Next
+        For Each c As JObject In Program.Seed("cases")
+            Table("CLSWORK_T").Add(c.DeepClone())
+        Next
     End Sub
 
     Public Function Table(ByVal sName As String) As JArray
