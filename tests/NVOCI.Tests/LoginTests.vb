@@ -1,7 +1,6 @@
 Imports System.IO
 Imports System.Reflection
 Imports Microsoft.Win32
-Imports Newtonsoft.Json.Linq
 Imports Xunit
 
 ''' <summary>
@@ -47,10 +46,6 @@ Public Class LoginTests
         cRegistryLib.SetRegistry_Version(Today.ToString("yyyyMMdd") & ".35")
     End Sub
 
-    Private Function Ctl(Of T As Control)(f As Form, sName As String) As T
-        Return CType(f.Controls.Find(sName, True)(0), T)
-    End Function
-
     ''' <summary>Runs a handler of a control the layout hides (the user's click on it).</summary>
     Private Sub Raise(f As Form, sHandler As String, Optional e As EventArgs = Nothing)
         f.GetType().GetMethod(sHandler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {f, If(e, EventArgs.Empty)})
@@ -94,10 +89,7 @@ Public Class LoginTests
 
     ''' <summary>The case numbers the stand-in server holds for the firm.</summary>
     Private Function StoredCases(sCLSUNI As String) As String
-        Using wc As New Net.WebClient
-            Dim rows As JArray = JArray.Parse(Text.Encoding.UTF8.GetString(wc.DownloadData("http://127.0.0.1:" & sPort & "/stub/store/CLSWORK_T")))
-            Return " | " & String.Join(",", rows.Where(Function(r) r("CLSUNI").ToString() = sCLSUNI).Select(Function(r) r("CASENO").ToString()).OrderBy(Function(c) c))
-        End Using
+        Return " | " & String.Join(",", StoreRows("CLSWORK_T").Where(Function(r) r("CLSUNI").ToString() = sCLSUNI).Select(Function(r) r("CASENO").ToString()).OrderBy(Function(c) c))
     End Function
 
     ''' <summary>Closed dialogs stay undisposed; Mono's finalizer cannot dispose a form that had an owner.</summary>
@@ -301,8 +293,8 @@ Public Class LoginTests
         Installed()
         MakeCard("1001", "王小明", "內政部憑證管理中心")
         Dim cRegistryLib As New CylaZa.RegistryLib
-        cRegistryLib.SetRegistry_WebService("127.0.0.1:" & sPort)
-        Dim sHost As String = "http://127.0.0.1:" & sPort
+        cRegistryLib.SetRegistry_WebService(Host)
+        Dim sHost As String = "http://" & Host
         Dim browser As New Browser
         Using dlg As New Dialogs
             Dim main As NVOCI_Main.frmnvocimain = Open()

@@ -11,60 +11,22 @@ Imports Xunit
 ''' seeded through the program's own library, as the work screen's sub-forms save them.
 ''' </summary>
 Public Class ReportTests
-    Private ReadOnly sHost As String = "127.0.0.1:" & If(Environment.GetEnvironmentVariable("NVOCI_PORT"), "18080")
-    Private ReadOnly cWorkLib As PelraRa.publicLib
-    Private st As String = ""
-    Private msg As String = ""
+    Private Shared st As String = ""
+    Private Shared msg As String = ""
 
     Public Sub New()
-        Dim cRegistryLib As New CylaZa.RegistryLib
-        cRegistryLib.SetRegistry_WebService(sHost)
-        cWorkLib = New PelraRa.publicLib
+        Call New CylaZa.RegistryLib().SetRegistry_WebService(Host)
     End Sub
 
-    '各 Query 類別的空表 (表格須放在表單上)
-    Private Function NewView(ByVal cQuery As Object) As DataView
-        Dim grid As New DataGridView With {.AllowUserToAddRows = False}
-        Dim frm As New Form
-        frm.Controls.Add(grid)
-        cQuery.ClearDataGrid(grid)
-        Return CType(grid.DataSource, DataView)
+    '報表用的案件: 三種金額,建築、鋼構、防水工程,已開工 (新增如 WorkScreen.NewCase)
+    Private Shared Function SaveCase(ByVal sCLSUNI As String, ByVal sName As String, ByVal dA As Double, ByVal dB As Double, ByVal dC As Double) As String
+        Return NewCase(sCLSUNI, sName, , dA, dB, dC, "1,0,1,0,0,0,0,0,0,0,0,0,1,0", "1130301", "1141231")
     End Function
-
-    '新增案件 (上傳通道 + getClsWork_T_IUD);回傳伺服器編的案件編號
-    Private Function SaveCase(ByVal sCLSUNI As String, ByVal sName As String, ByVal dA As Double, ByVal dB As Double, ByVal dC As Double) As String
-        Dim view As DataView = NewView(New GarbeVia.QueryWork)
-        Dim row As DataRow = view.Table.NewRow()
-        row("案件編號") = "999999999999" : row("異動次數") = "0" : row("使用者帳號") = "1001" : row("營造業登記證號") = sCLSUNI
-        row("工程名稱") = sName : row("工程地點") = "臺中市西屯區" : row("契約金額") = dA : row("非屬營造業營業範圍之承攬金額") = dB
-        row("轉交金額") = dC : row("已估驗金額") = 0 : row("定作人") = "王定作" : row("承造人") = "甲營造有限公司" : row("設計人") = "李設計"
-        row("開工日期") = "1130301" : row("預定竣工日期") = "1141231" : row("簽約日期") = "1130201" : row("工程完工總價") = 0
-        row("承攬工程手冊頁數") = "12" : row("表之附冊別") = "1" : row("完工狀態") = "0-施工中" : row("送件狀態") = "0-未送件"
-        row("GUID") = Guid.NewGuid().ToString() : row("工程性質") = "0-建築工程"
-        view.Table.Rows.Add(row)
-        Dim sFile As String = cWorkLib.GetDataFileName(sCLSUNI)
-        cWorkLib.setCLSWORK_T_JsonAndToZip(view, 0, sFile, "王小明")
-        Dim sCaseNo As String = cWorkLib.SetJsonDataParam3("getClsWork_T_IUD", sFile, "Ins", "1,0,1,0,0,0,0,0,0,0,0,0,1,0", st, msg)
-        Assert.Equal("Y", st)
-        Return sCaseNo
-    End Function
-
-    '估驗明細 {序號, 年月, 金額, 發票, 送件狀態},伺服器再重算已估驗金額 (如 frmworklist 儲存)
-    Private Sub SaveWorkList(ByVal sCaseNo As String, ByVal lines As Object()())
-        Dim view As DataView = NewView(New GarbeVia.QueryCLSWORKLIST_T)
-        For Each l As Object() In lines
-            view.Table.Rows.Add(l(0), l(1), l(2), l(3), sCaseNo, l(4), "", "")
-        Next
-        Dim sFile As String = cWorkLib.GetDataFileName(sCaseNo)
-        cWorkLib.setCLSWORKLIST_T_JsonAndToZip(view, 0, sFile, "王小明")
-        cWorkLib.SetJsonDataParam2("getClsWorkList_T_IUD", sFile, sCaseNo, st, msg)
-        Assert.Equal("Y", st)
-        cWorkLib.SetJsonDataParam4("SetUpdCLSWORK_T", "0", sCaseNo, "0", "1001", st, msg)
-    End Sub
 
     '預算追加一次、追減一次 (如 frmMONEY 儲存)
-    Private Sub SaveBudget(ByVal sCaseNo As String, ByVal dUp As Double, ByVal dDown As Double)
-        Dim view As DataView = NewView(New GarbeVia.QueryCLSMON_HIST)
+    Private Shared Sub SaveBudget(ByVal sCaseNo As String, ByVal dUp As Double, ByVal dDown As Double)
+        Dim cWorkLib As New PelraRa.publicLib
+        Dim view As DataView = EmptyView(New GarbeVia.QueryCLSMON_HIST)
         view.Table.Rows.Add("1", dUp, "0-追加", sCaseNo)
         view.Table.Rows.Add("2", dDown, "1-追減", sCaseNo)
         Dim sFile As String = cWorkLib.GetDataFileName(sCaseNo)
@@ -75,8 +37,9 @@ Public Class ReportTests
     End Sub
 
     '兩張建造執照 (如 frmIndexkey 儲存)
-    Private Sub SaveLicences(ByVal sCaseNo As String)
-        Dim view As DataView = NewView(New GarbeVia.QueryCLSWORKINDEXKEY)
+    Private Shared Sub SaveLicences(ByVal sCaseNo As String)
+        Dim cWorkLib As New PelraRa.publicLib
+        Dim view As DataView = EmptyView(New GarbeVia.QueryCLSWORKINDEXKEY)
         view.Table.Rows.Add("1", "(113)中工建字第00123號", "113", "0", "00123", "1130301", "1141231", "", "I40113100123", "", "", sCaseNo, "7")
         view.Table.Rows.Add("2", "(113)中工建字第00124號", "113", "0", "00124", "1130415", "1150630", "", "I40113100124", "", "", sCaseNo, "7")
         Dim sFile As String = cWorkLib.GetDataFileName(sCaseNo)
@@ -85,54 +48,10 @@ Public Class ReportTests
         Assert.Equal("Y", st)
     End Sub
 
-    '113 年度申報這些案件 (如 frmDECLARE):案件改為送件中,並存下淨值與結算日期
-    Private Sub DeclareYear(ByVal sCLSUNI As String, ByVal sCaseNos As String())
-        Dim sFile As String = cWorkLib.GetDataFileName(sCLSUNI)
-        cWorkLib.SetJsonDataParam("getClsWork_T", sFile, st, msg, sCLSUNI, "1001")
-        cWorkLib.CallZipText(sFile)
-        Dim grid As New DataGridView
-        Call New Form().Controls.Add(grid)
-        Dim view As DataView = New GarbeVia.QueryWork().CallWebServices_CLSWork_T(grid, sFile)
-        view.RowFilter = "案件編號 IN ('" & String.Join("','", sCaseNos) & "')"
-        view.Table.Columns.Add(New DataColumn("勾選", GetType(Boolean)) With {.DefaultValue = True})
-        sFile = cWorkLib.GetDataFileName(sCLSUNI)
-        cWorkLib.setCLSVALUE_T_JsonAndToZip(New DataView(view.ToTable()), 0, sFile)
-        cWorkLib.SetJsonDataParamALL("setCLSVALUE_T_I", st, msg, sFile, sCLSUNI, "113", "2,000,000", "1130531", "0912345678", "a@example.com", "王小明")
-        Assert.Equal("Y", st)
-    End Sub
-
-    '登入後的工作畫面,屬性如登入畫面所設
-    Private Function OpenWorkScreen(ByVal sCLSUNI As String, ByVal sCLSUNI_NAME As String) As frmnvociwork.frmnvociWork
-        Dim firms As New List(Of PelraRa.CLS_CLIS)
-        cWorkLib.SetJsonDataParam1_data("list/Whitelist/CLS/1001?type=0", st, msg, firms)
-        Dim frm As New frmnvociwork.frmnvociWork With {.WorkUSERID = "1001", .WorkUSERID_Name = "王小明", .WorkCLSUNI = sCLSUNI,
-            .CLSUNI_NAME = sCLSUNI_NAME, .PAS_NAME = "臺中市", .sPAS = "7", .AUTHORITY = "1", .sLonginType = "營造廠",
-            .cd_CLS_CLIS = firms, .sVer = "20240101.35"}
-        frm.Show()
-        Application.DoEvents()
-        Return frm
-    End Function
-
-    Private Shared Function Ctl(Of T As Control)(ByVal frm As Control, ByVal sName As String) As T
-        Return CType(frm.Controls.Find(sName, True).Single(), T)
-    End Function
-
-    '在清單上點選該案件
+    '在清單上點選該案件,其資料帶入欄位
     Private Shared Sub SelectCase(ByVal frm As Form, ByVal sCaseNo As String)
-        Dim grid As DataGridView = Ctl(Of DataGridView)(frm, "DataGridView1")
-        grid.CurrentCell = grid.Rows.Cast(Of DataGridViewRow).Single(Function(r) CType(r.DataBoundItem, DataRowView)("案件編號").ToString() = sCaseNo).Cells(6)
-        Application.DoEvents()
+        SelectRow(frm, "案件編號", sCaseNo)
         Assert.Equal(sCaseNo, Ctl(Of TextBox)(frm, "EdtCASENO").Text)
-    End Sub
-
-    '按鈕:看得見的以 PerformClick,版面隱藏的呼叫其 Click 處理常式
-    Private Shared Sub Click(ByVal frm As Form, ByVal sButton As String)
-        Dim btn As Button = Ctl(Of Button)(frm, sButton)
-        If btn.Visible Then
-            btn.PerformClick()
-        Else
-            frm.GetType().GetMethod(sButton & "_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, {btn, EventArgs.Empty})
-        End If
     End Sub
 
     ''' <summary>
@@ -163,7 +82,8 @@ Public Class ReportTests
                     If Prepare IsNot Nothing Then Prepare(frm)
                     f.BeginInvoke(New Action(Sub()
                                                  Try
-                                                     ReportTests.Click(frm, Button)
+                                                     '版面隱藏的按鈕以其 Click 處理常式
+                                                     Click(frm, Button, If(Ctl(Of Button)(frm, Button).Visible, Nothing, Button & "_Click"))
                                                  Finally
                                                      finished = True
                                                  End Try
@@ -178,11 +98,15 @@ Public Class ReportTests
         End Function
     End Class
 
-    Private Function StoreRows(ByVal sTable As String) As JArray
-        Using wc As New WebClient
-            Return JArray.Parse(Encoding.UTF8.GetString(wc.DownloadData("http://" & sHost & "/stub/store/" & sTable)))
-        End Using
-    End Function
+    '工作畫面 (點選 sCaseNo,若有) 按下 sButton,列印的畫面由 run 回答
+    Private Shared Sub PrintFrom(ByVal dlg As Dialogs, ByVal run As PrintRun, ByVal sCLSUNI As String, ByVal sCLSUNI_NAME As String,
+                             Optional ByVal sCaseNo As String = Nothing, Optional ByVal sButton As String = "ButPrint")
+        Dim frm As frmnvociwork.frmnvociWork = Open(sCLSUNI, sCLSUNI_NAME, "1001")
+        If sCaseNo IsNot Nothing Then SelectCase(frm, sCaseNo)
+        dlg.FormAnswer = AddressOf run.Answer
+        Click(frm, sButton)
+        frm.Close()
+    End Sub
 
     Private Shared Function Column(ByVal t As DataTable, ByVal sName As String) As String()
         Return t.Rows.Cast(Of DataRow).Select(Function(r) r(sName).ToString()).ToArray()
@@ -195,14 +119,11 @@ Public Class ReportTests
         Using dlg As New Dialogs
             Dim sCase1 As String = SaveCase("D45678", "總額工程一", 1000000, 100000, 50000)
             SaveBudget(sCase1, 300000, 50000)
-            SaveWorkList(sCase1, {New Object() {"1", "11303", 150000, "CD12345678", "0-未送件"}, New Object() {"2", "11304", 50000, "CD12345679", "0-未送件"}})
+            AddWorkLines(sCase1, "", New Object() {"1", "11303", 150000, "CD12345678", "0-未送件"}, New Object() {"2", "11304", 50000, "CD12345679", "0-未送件"})
             Dim sCase2 As String = SaveCase("D45678", "總額工程二", 500000, 0, 0)
             SaveCase("D45678", "未申報工程", 700000, 0, 0)
-            DeclareYear("D45678", {sCase1, sCase2})
-            Dim frm As frmnvociwork.frmnvociWork = OpenWorkScreen("D45678", "丁營造有限公司")
-            dlg.FormAnswer = AddressOf run.Answer
-            Ctl(Of Button)(frm, "ButPrint").PerformClick()
-            frm.Close()
+            DeclareCase("D45678", {sCase1, sCase2}, "113", "2,000,000")
+            PrintFrom(dlg, run, "D45678", "丁營造有限公司")
             Assert.Empty(dlg.Shown)
         End Using
         Dim t As DataTable = run.Tables("CLSWORK_T_ALL")
@@ -230,17 +151,14 @@ Public Class ReportTests
         Dim run As New PrintRun With {.Button = "Button6",
             .Prepare = Sub(p) CType(GetType(frmnvociwork.frmPrint).GetProperty("OpenFileDialog1", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(p), OpenFileDialog).FileName = sPdf}
         Using dlg As New Dialogs
-            Dim frm As frmnvociwork.frmnvociWork = OpenWorkScreen("A12345", "甲營造有限公司")
-            dlg.FormAnswer = AddressOf run.Answer
-            Ctl(Of Button)(frm, "ButPrint").PerformClick()
-            frm.Close()
+            PrintFrom(dlg, run, "A12345", "甲營造有限公司")
             Assert.Equal({"承攬總額結算表檔案上傳成功!!"}, dlg.Shown)
         End Using
-        Dim stored As JObject = StoreRows("FILES").Cast(Of JObject).Last()
+        Dim stored As JObject = StoreRows("FILES").Last()
         Assert.Equal({"UploadAction2", "A12345", "前總額結算", "signed_summary.PDF"},
                      {stored("KIND").ToString(), stored("INDEX_KEY").ToString(), stored("OP_USER").ToString(), stored("FILENAME").ToString()})
         Using wc As New WebClient
-            Assert.Equal(File.ReadAllBytes(sPdf), wc.DownloadData("http://" & sHost & "/stub/files/" & stored("No").ToString()))
+            Assert.Equal(File.ReadAllBytes(sPdf), wc.DownloadData("http://" & Host & "/stub/files/" & stored("No").ToString()))
         End Using
     End Sub
 
@@ -251,11 +169,7 @@ Public Class ReportTests
             Dim sCaseNo As String = SaveCase("B23456", "明細表工程", 3000000, 300000, 0)
             SaveBudget(sCaseNo, 500000, 100000)
             SaveLicences(sCaseNo)
-            Dim frm As frmnvociwork.frmnvociWork = OpenWorkScreen("B23456", "乙營造股份有限公司")
-            SelectCase(frm, sCaseNo)
-            dlg.FormAnswer = AddressOf run.Answer
-            Ctl(Of Button)(frm, "ButPrint").PerformClick()
-            frm.Close()
+            PrintFrom(dlg, run, "B23456", "乙營造股份有限公司", sCaseNo)
             Assert.Empty(dlg.Shown)
         End Using
         Dim t As DataRow = run.Tables("CLSWORK_T").Rows.Cast(Of DataRow).Single()
@@ -277,13 +191,9 @@ Public Class ReportTests
         Using dlg As New Dialogs
             Dim sCaseNo As String = SaveCase("A12345", "帳務明細工程", 2000000, 200000, 100000)
             SaveBudget(sCaseNo, 300000, 50000)
-            SaveWorkList(sCaseNo, {New Object() {"1", "11303", 400000, "AB22345678", "0-未送件"}, New Object() {"2", "11305", 250000, "AB22345679", "0-未送件"}})
+            AddWorkLines(sCaseNo, "", New Object() {"1", "11303", 400000, "AB22345678", "0-未送件"}, New Object() {"2", "11305", 250000, "AB22345679", "0-未送件"})
             SaveLicences(sCaseNo)
-            Dim frm As frmnvociwork.frmnvociWork = OpenWorkScreen("A12345", "甲營造有限公司")
-            SelectCase(frm, sCaseNo)
-            dlg.FormAnswer = AddressOf run.Answer
-            Ctl(Of Button)(frm, "Button13").PerformClick()
-            frm.Close()
+            PrintFrom(dlg, run, "A12345", "甲營造有限公司", sCaseNo, "Button13")
             Assert.Empty(dlg.Shown)
         End Using
         Dim d As DataTable = run.Tables("CLSWORK_T_Details")
@@ -308,12 +218,8 @@ Public Class ReportTests
         Dim run As New PrintRun With {.Button = "Button3", .Names = {"CLSWORK_T_Details", "CLSWORK_T_DetailsMONEY", "CLSWORKINDEXKEY_Q"}}
         Using dlg As New Dialogs
             Dim sCaseNo As String = SaveCase("A12345", "已認列工程", 1000000, 0, 0)
-            SaveWorkList(sCaseNo, {New Object() {"1", "11201", 100000, "EF12345678", "2-已鎖定"}, New Object() {"2", "11303", 300000, "EF12345679", "0-未送件"}})
-            Dim frm As frmnvociwork.frmnvociWork = OpenWorkScreen("A12345", "甲營造有限公司")
-            SelectCase(frm, sCaseNo)
-            dlg.FormAnswer = AddressOf run.Answer
-            Ctl(Of Button)(frm, "ButPrint").PerformClick()
-            frm.Close()
+            AddWorkLines(sCaseNo, "", New Object() {"1", "11201", 100000, "EF12345678", "2-已鎖定"}, New Object() {"2", "11303", 300000, "EF12345679", "0-未送件"})
+            PrintFrom(dlg, run, "A12345", "甲營造有限公司", sCaseNo)
             Assert.Empty(dlg.Shown)
         End Using
         Dim d As DataTable = run.Tables("CLSWORK_T_Details")
@@ -332,11 +238,7 @@ Public Class ReportTests
         Dim sCaseNo As String
         Using dlg As New Dialogs
             sCaseNo = SaveCase("A12345", "展期工程", 1800000, 0, 0)
-            Dim frm As frmnvociwork.frmnvociWork = OpenWorkScreen("A12345", "甲營造有限公司")
-            SelectCase(frm, sCaseNo)
-            dlg.FormAnswer = AddressOf run.Answer
-            Ctl(Of Button)(frm, "ButPrint").PerformClick()
-            frm.Close()
+            PrintFrom(dlg, run, "A12345", "甲營造有限公司", sCaseNo)
             Assert.Empty(dlg.Shown)
         End Using
         Dim a As DataRow = run.Tables("CLSWORK_ANNEX").Rows.Cast(Of DataRow).Single()
@@ -351,10 +253,10 @@ Public Class ReportTests
         Dim browser As New Browser
         Using dlg As New Dialogs
             Dim sCaseNo As String = SaveCase("A12345", "附件工程", 100000, 0, 0)
-            Dim frm As frmnvociwork.frmnvociWork = OpenWorkScreen("A12345", "甲營造有限公司")
+            Dim frm As frmnvociwork.frmnvociWork = Open("A12345", "甲營造有限公司", "1001")
             SelectCase(frm, sCaseNo)
             For Each sButton As String In {"Button11", "Button12", "Button2"}
-                Ctl(Of Button)(frm, sButton).PerformClick()
+                Click(frm, sButton)
             Next
             frm.Close()
             Assert.Empty(dlg.Shown)
@@ -365,7 +267,7 @@ Public Class ReportTests
                                         "1/" & b64(sCaseNo) & "?bmpas=7&op_user=" & b64("前工程資料")}
             Assert.Equal(3, opened.Length)
             For i As Integer = 0 To 2
-                Dim sPrefix As String = "http://" & sHost & "/clsvalue/annexUpload/" & expected(i) & "&token="
+                Dim sPrefix As String = "http://" & Host & "/clsvalue/annexUpload/" & expected(i) & "&token="
                 Dim sUrl As String = opened.Single(Function(o) o.StartsWith(sPrefix))
                 Assert.NotEqual(sPrefix, sUrl)
                 Using wc As New WebClient
@@ -381,8 +283,8 @@ Public Class ReportTests
     Public Sub Help_OpensTheFlowChartPageBesideTheProgram()
         Dim browser As New Browser
         Using dlg As New Dialogs
-            Dim frm As frmnvociwork.frmnvociWork = OpenWorkScreen("A12345", "甲營造有限公司")
-            GetType(frmnvociwork.frmnvociWork).GetMethod("LinkLabel2_LinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, {Ctl(Of LinkLabel)(frm, "LinkLabel2"), Nothing})
+            Dim frm As frmnvociwork.frmnvociWork = Open("A12345", "甲營造有限公司", "1001")
+            Click(frm, "LinkLabel2", "LinkLabel2_LinkClicked")
             frm.Close()
             Assert.Empty(dlg.Shown)
         End Using
