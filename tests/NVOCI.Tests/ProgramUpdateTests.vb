@@ -39,8 +39,13 @@ Public Class ProgramUpdateTests
             Dim values As XElement = XElement.Load(Path.Combine(Environment.GetEnvironmentVariable("HOME"), ".mono", "registry", "CurrentUser", "software", "nvoci", "values.xml"))
             Assert.Equal(sServerVersion, values.Elements("value").Single(Function(v) v.@name = "Version").Value)
         Finally
-            For Each p As Process In Process.GetProcessesByName("NVOCI_Main")
-                p.Kill()
+            ' the restarted program: under Mono its process is named after the runtime, so find it by its command line
+            Dim sExe As String = Path.Combine(Application.StartupPath, "NVOCI_Main.exe")
+            For Each p As Process In Process.GetProcesses()
+                Try
+                    If File.ReadAllText("/proc/" & p.Id & "/cmdline").Contains(sExe) Then p.Kill()
+                Catch ex As Exception When TypeOf ex Is IOException OrElse TypeOf ex Is UnauthorizedAccessException
+                End Try
             Next
             File.Delete(sUpdated)
         End Try
