@@ -23,8 +23,8 @@ Namespace FastReport
 
         ''' <summary>The control ShowPrepared prints the prepared pages into.</summary>
         Public Property Preview As Preview.PreviewControl
-        ''' <summary>The lines of each prepared page.</summary>
-        Public ReadOnly Property PreparedPages As New List(Of List(Of String))
+        ' the lines of each prepared page
+        Private ReadOnly PreparedPages As New List(Of List(Of String))
 
         Public Sub Load(ByVal fileName As String)
             layout = New XmlDocument
@@ -94,8 +94,8 @@ End Namespace
 
 Namespace FastReport.Utils
     Public Class Res
-        ''' <summary>The locale file of the engine's own texts; this stand-in's preview has none to translate.</summary>
-        Public Shared Property LocaleFile As String
+        ' the locale file of the engine's own texts; this stand-in's preview has none to translate
+        Private Shared LocaleFile As String
 
         Public Shared Sub LoadLocale(ByVal fileName As String)
             LocaleFile = fileName
