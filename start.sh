@@ -27,4 +27,7 @@ openssl pkcs12 -export -in "$tmp/card.pem" -inkey "$tmp/card.key" -out "$app/car
 rm -rf "$tmp"
 cd "$app"
 export MONO_IOMAP=all http_proxy="http://127.0.0.1:$port"
-if [ -n "$DISPLAY" ]; then mono NVOCI_Main.exe; else xvfb-run -a mono NVOCI_Main.exe; fi
+# a newer version on the server: the program starts NVOCIProgramUpdate.exe and ends, the updater starts it again;
+# the stand-in server (and Xvfb) stay until the last of them ends
+run='mono NVOCI_Main.exe; while pgrep -f "$PWD/(NVOCI_Main|NVOCIProgramUpdate)\.exe" >/dev/null; do sleep 1; done'
+if [ -n "$DISPLAY" ]; then bash -c "$run"; else xvfb-run -a bash -c "$run"; fi
