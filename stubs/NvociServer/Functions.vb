@@ -212,7 +212,7 @@ Public Module Functions
             Case "getCLSDAT"
                 Return Answer("Y", "", Program.Seed("filingPeriod").ToString())
             Case "getSTART_CLSDAT"
-                Return Answer("Y", "", If(InFilingPeriod(), "Y", "N"))
+                Return Answer("Y", "", If(InStartPeriod(), "Y", "N"))
             Case "SetCLSCHECK_LOCKING_I"
                 '[USERID, CLSUNI]: 同一營造業已有人登錄時拒絕
                 If Rows("LOCKING", "CLSUNI", p(1)).Count > 0 Then Return Answer("N", "此帳號目前已登錄", "N")
@@ -341,8 +341,9 @@ Public Module Functions
         Return Nothing
     End Function
 
-    Private Function InFilingPeriod() As Boolean
-        Dim period As String() = Program.Seed("filingPeriod").ToString().Split(","c)
+    '登入時的申報開放期間 (seed 的 startPeriod "MMdd,MMdd",與申報期間 filingPeriod 各自設定)
+    Private Function InStartPeriod() As Boolean
+        Dim period As String() = Program.Seed("startPeriod").ToString().Split(","c)
         Dim sToday As String = Date.Now.ToString("MMdd")
         Return String.CompareOrdinal(sToday, period(0)) >= 0 AndAlso String.CompareOrdinal(sToday, period(1)) <= 0
     End Function
@@ -425,7 +426,7 @@ Public Module Functions
         Return Answer("Y", "", up.Count.ToString())
     End Function
 
-    '[F, CLSUNI, CLSYY, CLSTOTAL, CLSDAT, MOBILE, EMAIL, OP_USER]: 年度申報;勾選的案件改為送件中
+    '[F, CLSUNI, CLSYY, CLSTOTAL, CLSDAT, MOBILE, EMAIL, OP_USER]: 年度申報;勾選的案件改為送件中,其未申報的估驗明細亦同 (蓋上申報年度)
     Private Function DeclareYear(ByVal sFunc As String, ByVal p As List(Of String)) As String
         '申報畫面不送年度 (EdtCLSYY 為隱藏空白): 以結算日期 yyyMMdd 的年度為申報年度
         If p(2) = "" AndAlso p(4).Length > 4 Then p(2) = p(4).Substring(0, p(4).Length - 4)
@@ -448,6 +449,7 @@ Public Module Functions
             c("SENDED") = "1"
             For Each l As JObject In Rows("CLSWORKLIST_T", "CASENO", S(c, "CASENO")).Where(Function(x) S(x, "CLSYY") = "")
                 l("CLSYY") = p(2)
+                l("SENDED") = "1"
             Next
         Next
         Dim dTotal As Double = Num(p(3))

@@ -188,20 +188,25 @@ Public Class ReportTests
     <Fact>
     Public Sub AccountDetails_WorkScreen_RunsTheBalanceDownTheCaseLinesWithBudgetAndLicences()
         Dim run As New PrintRun With {.Names = {"CLSWORK_T_Details", "CLSWORK_T_DetailsMONEY", "CLSWORKINDEXKEY_Q"}}
+        Dim filed As New PrintRun With {.Names = {"CLSWORK_T_Details"}}
         Using dlg As New Dialogs
             Dim sCaseNo As String = SaveCase("A12345", "帳務明細工程", 2000000, 200000, 100000)
             SaveBudget(sCaseNo, 300000, 50000)
             AddWorkLines(sCaseNo, "", New Object() {"1", "11303", 400000, "AB22345678", "0-未送件"}, New Object() {"2", "11305", 250000, "AB22345679", "0-未送件"})
             SaveLicences(sCaseNo)
             PrintFrom(dlg, run, "A12345", "甲營造有限公司", sCaseNo, "Button13")
+            '申報後案件與其估驗明細同為送件中,明細表照列
+            DeclareCase("A12345", {sCaseNo}, "102")
+            PrintFrom(dlg, filed, "A12345", "甲營造有限公司", sCaseNo, "Button13")
             Assert.Empty(dlg.Shown)
         End Using
-        Dim d As DataTable = run.Tables("CLSWORK_T_Details")
-        Assert.Equal({"0", "400000", "250000"}, Column(d, "估驗金額"))
-        Assert.Equal({"", "113年03月", "113年05月"}, Column(d, "估驗日期"))
-        Assert.Equal({"0", "1550000", "1300000"}, Column(d, "未估驗金額"))
-        Assert.All(Column(d, "已估驗金額"), Sub(x) Assert.Equal("650000", x))
-        Assert.All(Column(d, "ABC金額"), Sub(x) Assert.Equal("1950000", x))
+        For Each d As DataTable In {run.Tables("CLSWORK_T_Details"), filed.Tables("CLSWORK_T_Details")}
+            Assert.Equal({"0", "400000", "250000"}, Column(d, "估驗金額"))
+            Assert.Equal({"", "113年03月", "113年05月"}, Column(d, "估驗日期"))
+            Assert.Equal({"0", "1550000", "1300000"}, Column(d, "未估驗金額"))
+            Assert.All(Column(d, "已估驗金額"), Sub(x) Assert.Equal("650000", x))
+            Assert.All(Column(d, "ABC金額"), Sub(x) Assert.Equal("1950000", x))
+        Next
         Dim m As DataTable = run.Tables("CLSWORK_T_DetailsMONEY")
         Assert.Equal({"第 1 次追加", "第 2 次追減", "預算追加減合計", "變更後契約金額"}, Column(m, "SEQ"))
         Assert.Equal({"300000", "50000", "250000", "2250000"}, Column(m, "MONEY"))
