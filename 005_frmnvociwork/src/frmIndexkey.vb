@@ -549,6 +549,12 @@ Public Class frmIndexkey
             ElseIf DataStatus = DataType.Updata Then      '修改 修改模式資料尚未轉入datatable
                 ' AcceptChanges removes rows pending deletion from the table. The loop then finds
                 ' the table index of the row whose case number and serial match the form.
+                ' Under Mono the reset that AcceptChanges raises refills the bound boxes from the row
+                ' without first taking their text into it, so a value set by code and never left by
+                ' focus (the looked-up 使用執照 key) is written to the row first.
+                For Each b As Binding In BindingContext(MyDataView).Bindings
+                    b.WriteValue()
+                Next
                 MyDataView.Table.AcceptChanges() '移入OK後,先接受,再資料遞回
                 Dim iCols As Integer = 0
                 Dim oRow As DataRow
