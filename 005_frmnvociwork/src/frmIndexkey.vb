@@ -219,6 +219,9 @@ Public Class frmIndexkey
         drv.EndEdit()
     End Sub
     Public Sub RemoveDataBindings()
+        ' Mono leaves a removed binding on its box's events: a box leaving focus would write into the old
+        ' view's row and refill every box from it. Suspending the old view's manager stops those bindings.
+        EdtYYY.DataBindings("Text").BindingManagerBase.SuspendBinding()
         EdtYYY.DataBindings.Remove(EdtYYY.DataBindings("Text"))
         edtKIND.DataBindings.Remove(edtKIND.DataBindings("SelectedValue"))
         EdtNO1.DataBindings.Remove(EdtNO1.DataBindings("Text"))

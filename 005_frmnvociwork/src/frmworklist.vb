@@ -223,6 +223,9 @@ Public Class frmworklist
 
 
     Sub RemoveDataBindings()
+        ' Mono leaves a removed binding on its box's events: a box leaving focus would write into the old
+        ' view's row and refill every box from it. Suspending the old view's manager stops those bindings.
+        EdtYYYMM.DataBindings.Item("Text").BindingManagerBase.SuspendBinding()
         EdtYYYMM.DataBindings.Remove(EdtYYYMM.DataBindings.Item("Text"))
         EdtMONEY.DataBindings.Remove(EdtMONEY.DataBindings.Item("Text"))
         EdtTICKET.DataBindings.Remove(EdtTICKET.DataBindings.Item("Text"))
