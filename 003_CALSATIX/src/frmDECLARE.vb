@@ -67,8 +67,8 @@ Public Class frmDECLARE
                         EdtCLSDAT.Focus()
                     Else
                         ' The digits are laid out as year/month/day before IsDate, e.g. 1130531
-                        ' becomes "113/05/31"; a value too large for Integer throws and the empty
-                        ' Catch lets it pass.
+                        ' becomes "113/05/31"; a value too large for Integer throws and is refused
+                        ' as not a date.
                         myDate = Format(CType(EdtCLSDAT.Text, Integer), "000/00/00")
                         If Not IsDate(myDate) Then
                             errormsg = "結算日期  : 輸入非日期資料"
@@ -76,6 +76,8 @@ Public Class frmDECLARE
                         End If
                     End If
                 Catch ex As Exception
+                    errormsg = "結算日期  : 輸入非日期資料"
+                    EdtCLSDAT.Focus()
                 End Try
 
             End If
@@ -99,12 +101,14 @@ Public Class frmDECLARE
                 Try
                     mcls = CType(EdtCLSTOTAL.Text, Double)
                     ' Only negative values are rejected; zero passes, and text that cannot be
-                    ' parsed is ignored by the empty Catch.
+                    ' parsed is refused as not a number.
                     If mcls < 0 Then
                         errormsg = "淨值 : 負數承攬工程，未辦增資受罰"
                         EdtCLSTOTAL.Focus()
                     End If
                 Catch ex As Exception
+                    errormsg = "淨值  : 輸入非數字資料"
+                    EdtCLSTOTAL.Focus()
                 End Try
             End If
         End If
@@ -123,22 +127,21 @@ Public Class frmDECLARE
 
         End If
 
-        If Not CheckBox1.Checked Then
-            ''檢查是否有選取 --------------------------------------
-            If errormsg.Equals("") Then
-                For Each dr As DataRow In MyDataView.Table.Rows
-                    Try
-                        If CType(dr.Item("勾選"), Boolean) Then
-                            i_COUNT += 1
-                        End If
-                    Catch
-                    End Try
+        i_COUNT = 0
+        ''檢查是否有選取 --------------------------------------
+        If errormsg.Equals("") Then
+            For Each dr As DataRow In MyDataView.Table.Rows
+                Try
+                    If CType(dr.Item("勾選"), Boolean) Then
+                        i_COUNT += 1
+                    End If
+                Catch
+                End Try
 
-                Next
-                If i_COUNT = 0 Then
-                    errormsg = "尚未勾選任何資料,請勾選上傳案件!!"
-                    EdtCLSYY.Focus()
-                End If
+            Next
+            If i_COUNT = 0 And Not CheckBox1.Checked Then
+                errormsg = "尚未勾選任何資料,請勾選上傳案件!!"
+                EdtCLSYY.Focus()
             End If
         End If
 
@@ -154,12 +157,12 @@ Public Class frmDECLARE
                         Try
                             ' The service reply is read as "a_b", and only b, the count of
                             ' invoices still not uploaded, blocks filing; e.g. "3_1" blocks. A
-                            ' reply that does not split into two integers leaves both counts at 0,
-                            ' and the project passes.
+                            ' reply that does not split into two integers blocks filing too.
                             mCOUNT = tCOUNT.Split("_")
                             mCOUNT1 = CType(mCOUNT(0), Integer)
                             mCOUNT2 = CType(mCOUNT(1), Integer)
                         Catch ex As Exception
+                            errormsg = "檢查是否有未上傳的發票發生錯誤 : " & smsg
                         End Try
                         ' The loop checks every row without stopping, so the message names the
                         ' last project that has invoices not uploaded.
@@ -214,6 +217,11 @@ Public Class frmDECLARE
 
     Private Sub frmDECLARE_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         GetQueryDataToDataGridView()
+        '案件資料取得失敗 (訊息已顯示): 無案件清單無法申報
+        If MyDataView Is Nothing Then
+            Close()
+            Return
+        End If
         MessageBox.Show("電子申報者總表需填報印製上傳!!", APP_NAME, MessageBoxButtons.OK, MessageBoxIcon.Information)
         ' If any project arrives already ticked, no-data filing is disabled, so a firm with ticked
         ' projects cannot file an empty report.
@@ -244,8 +252,8 @@ Public Class frmDECLARE
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
 
         Dim errorMSG = CheckDate()
-        ' i_COUNT is filled only inside CheckDate, and only when no-data filing is unchecked and
-        ' the earlier checks passed, so CheckDate must run before this test.
+        ' i_COUNT is filled only inside CheckDate, and only when the earlier checks passed, so
+        ' CheckDate must run before this test.
         If i_COUNT > 0 And CheckBox1.Checked = False Then '有勾選資料，沒有勾選無資料申報
             If errorMSG.Equals("") Then
                 sDataFileName = cWorkLib.GetDataFileName(WorkCLSUNI)

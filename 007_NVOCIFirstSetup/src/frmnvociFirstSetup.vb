@@ -94,8 +94,9 @@ Public Class frmnvociFirstSetup
         Dim strMsg = ""
         If strMsg.Equals("") Then
             If Not edtport.Text.Equals("") Then
-                ' IsNumeric alone accepts more than plain digits, so a second check follows to
-                ' reject characters outside the single-byte range, such as full-width digits.
+                ' IsNumeric alone accepts more than plain digits, so further checks follow to
+                ' reject characters outside the single-byte range, such as full-width digits,
+                ' and then signs, decimals, exponents and numbers outside the ports 1 to 65535.
                 If Not IsNumeric(edtport.Text) Then
                     strMsg = "port : 輸入非數字資料"
                     ' On the first failure, focus moves to the port box so the user can
@@ -103,6 +104,9 @@ Public Class frmnvociFirstSetup
                     edtport.Focus()
                 ElseIf Not CheckInputCharType(edtport.Text) Then
                     strMsg = "port : 輸入非數字資料含有全形數字資料"
+                    edtport.Focus()
+                ElseIf edtport.Text Like "*[!0-9]*" OrElse edtport.Text.Length > 5 OrElse CInt(edtport.Text) < 1 OrElse CInt(edtport.Text) > 65535 Then
+                    strMsg = "port : 請輸入1到65535的整數"
                     edtport.Focus()
                 End If
             End If

@@ -409,6 +409,7 @@ Public Class frmnvocimain
             End If
         Catch ex As Exception
             SetunZipProgramUpdata = False
+            MessageBox.Show("錯誤訊息 : " & ex.Message, APP_NAME, MessageBoxButtons.OK, MessageBoxIcon.Information)
 
         End Try
     End Function

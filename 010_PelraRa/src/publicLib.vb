@@ -215,22 +215,22 @@ Public Class publicLib
         If System.IO.File.Exists(QueryDownload) = True Then
             Dim sZipFile As String = QueryDownload
 
-            Dim zipFileToExtract As New ZipFile(sZipFile, System.Text.Encoding.Default)
-            Dim insDir As String
-            tmpDir1 = SystemPath & "\TempQueryDownload\"
-            insDir = ""
-            If System.IO.Directory.Exists(tmpDir1) = False Then
-                My.Computer.FileSystem.CreateDirectory(tmpDir1)
-            End If
-            ''解壓到此資料夾
-            Dim sExtractBase As String = System.IO.Path.GetFullPath(tmpDir1)
-            For Each oEntry As ZipEntry In zipFileToExtract
-                Dim sEntryTarget As String = System.IO.Path.GetFullPath(System.IO.Path.Combine(sExtractBase, oEntry.FileName))
-                If sEntryTarget.StartsWith(sExtractBase, StringComparison.OrdinalIgnoreCase) Then
-                    oEntry.Extract(tmpDir1)
+            Using zipFileToExtract As New ZipFile(sZipFile, System.Text.Encoding.Default)
+                Dim insDir As String
+                tmpDir1 = SystemPath & "\TempQueryDownload\"
+                insDir = ""
+                If System.IO.Directory.Exists(tmpDir1) = False Then
+                    My.Computer.FileSystem.CreateDirectory(tmpDir1)
                 End If
-            Next
-            zipFileToExtract.Dispose()
+                ''解壓到此資料夾
+                Dim sExtractBase As String = System.IO.Path.GetFullPath(tmpDir1)
+                For Each oEntry As ZipEntry In zipFileToExtract
+                    Dim sEntryTarget As String = System.IO.Path.GetFullPath(System.IO.Path.Combine(sExtractBase, oEntry.FileName))
+                    If sEntryTarget.StartsWith(sExtractBase, StringComparison.OrdinalIgnoreCase) Then
+                        oEntry.Extract(tmpDir1)
+                    End If
+                Next
+            End Using
             '刪除壓縮檔
             Dim DeleFileStr As String = ""
             DeleFileStr = QueryDownload
@@ -965,7 +965,7 @@ Public Class publicLib
         Dim sRet = "N"
         Try
             '傳送參數到server端呼叫function
-            sRet = SetJsonDataParam1Result("Check_BLDCODE_UNLOCK", CLISNO, sstatus, smsg)
+            sRet = If(SetJsonDataParam1Result("Check_BLDCODE_UNLOCK", CLISNO, sstatus, smsg), "N")
         Catch ex As Exception
 
         End Try
@@ -1253,7 +1253,7 @@ Public Class publicLib
 
                 sPostResult = objZip.UploadFileByHttpWebRequest("http://" + GetRegistryWebServersName() + "/NVOCI/upload.do", SFILEPATHs, "upfile0", "application/zip", nvm)
 
-                sPostResult = "Y"
+                If sPostResult.Equals("success") Then sPostResult = "Y"
                 Return sPostResult
             Catch ex As Exception
                 MessageBox.Show("setJpgToZip 發生錯誤: " & ex.Message)
