@@ -129,16 +129,16 @@ Public Class frmDECLARE
 
         i_COUNT = 0
         ''檢查是否有選取 --------------------------------------
-        If errormsg.Equals("") Then
-            For Each dr As DataRow In MyDataView.Table.Rows
-                Try
-                    If CType(dr.Item("勾選"), Boolean) Then
-                        i_COUNT += 1
-                    End If
-                Catch
-                End Try
+        For Each dr As DataRow In MyDataView.Table.Rows
+            Try
+                If CType(dr.Item("勾選"), Boolean) Then
+                    i_COUNT += 1
+                End If
+            Catch
+            End Try
 
-            Next
+        Next
+        If errormsg.Equals("") Then
             If i_COUNT = 0 And Not CheckBox1.Checked Then
                 errormsg = "尚未勾選任何資料,請勾選上傳案件!!"
                 EdtCLSYY.Focus()
@@ -252,8 +252,7 @@ Public Class frmDECLARE
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
 
         Dim errorMSG = CheckDate()
-        ' i_COUNT is filled only inside CheckDate, and only when the earlier checks passed, so
-        ' CheckDate must run before this test.
+        ' i_COUNT is filled only inside CheckDate, so CheckDate must run before this test.
         If i_COUNT > 0 And CheckBox1.Checked = False Then '有勾選資料，沒有勾選無資料申報
             If errorMSG.Equals("") Then
                 sDataFileName = cWorkLib.GetDataFileName(WorkCLSUNI)
