@@ -308,7 +308,8 @@ Public Class frmIndexkey
                         End If
                     End If
                 Catch ex As Exception
-
+                    CheckDate = "開工日期 : 輸入非日期資料"
+                    edtcommence_date.Focus()
                 End Try
             Else
                 If edtcommence_date.Text.Equals("") Then
@@ -341,7 +342,8 @@ Public Class frmIndexkey
                         End If
                     End If
                 Catch ex As Exception
-
+                    CheckDate = "預定竣工日期 : 輸入非日期資料"
+                    edtpre_complete_date.Focus()
                 End Try
             Else
                 If edtpre_complete_date.Text.Equals("") Then
@@ -374,7 +376,8 @@ Public Class frmIndexkey
                         End If
                     End If
                 Catch ex As Exception
-
+                    CheckDate = "實際竣工日期 : 輸入非日期資料"
+                    edtCOMPLETE_DATE.Focus()
                 End Try
             End If
         End If

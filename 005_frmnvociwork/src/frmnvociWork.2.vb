@@ -67,6 +67,7 @@ Partial Public Class frmnvociWork
                 ' Runs even if setting up the child form threw, so the child is always closed and
                 ' this form is shown again.
                 frm.Close()
+                frm.Dispose()
                 frm = Nothing
                 Me.Show()
             End Try
@@ -115,6 +116,7 @@ Partial Public Class frmnvociWork
                 MessageBox.Show(ex.Message)
             Finally
                 frm.Close()
+                frm.Dispose()
                 frm = Nothing
                 Me.Show()
             End Try
@@ -639,7 +641,9 @@ Partial Public Class frmnvociWork
                     cWorkLib.SetJsonDataParam3("getClsWork_T_IUD", sDataFileName, DataStatusName, WorkCheckSeva, sstatus, smsg)
                     If sstatus.Equals("Y") Then
                     Else
+                        ' Not saved: the form stays in insert or update mode with the edits, as when CheckDate fails.
                         MessageBox.Show("錯誤訊息 : " & smsg, APP_NAME, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        Exit Sub
                     End If
 
                     cQueryWork.ClearDataGrid(DataGridView1)

@@ -53,6 +53,7 @@ Partial Public Class frmnvociWork
         Finally
             ' Close the dialog whether or not ShowDialog threw, then show this form again.
             frmPrinf.Close()
+            frmPrinf.Dispose()
             frmPrinf = Nothing
             Show()
         End Try
@@ -288,8 +289,8 @@ Partial Public Class frmnvociWork
         If RetError.Equals("") Then
             If Not edtcommence_date.Text.Equals("") Then
                 ' Empty is allowed for this date. When it is filled, it must be numeric, pass
-                ' CheckInputCharType, be 7 digits and form a real date. Any exception is swallowed
-                ' and leaves RetError as it was.
+                ' CheckInputCharType, be 7 digits and form a real date. An exception (a number CInt
+                ' cannot take, such as 1234E56) counts as not a date.
                 Try
                     If Not IsNumeric(edtcommence_date.Text) Then
                         RetError = "開工日期 : 輸入非數字資料"
@@ -315,6 +316,8 @@ Partial Public Class frmnvociWork
                         End If
                     End If
                 Catch ex As Exception
+                    RetError = "開工日期 : 輸入非日期資料"
+                    edtcommence_date.Focus()
                 End Try
             End If
         End If
@@ -341,6 +344,8 @@ Partial Public Class frmnvociWork
                         End If
                     End If
                 Catch ex As Exception
+                    RetError = "預定竣工日期 : 輸入非日期資料"
+                    edtpre_complete_date.Focus()
                 End Try
             End If
         End If
@@ -367,6 +372,8 @@ Partial Public Class frmnvociWork
                         End If
                     End If
                 Catch ex As Exception
+                    RetError = "實際竣工日期 : 輸入非日期資料"
+                    EdtCOMPLETE_DATE.Focus()
                 End Try
             End If
         End If
@@ -516,6 +523,8 @@ Partial Public Class frmnvociWork
                     End If
 
                 Catch ex As Exception
+                    RetError = "簽約日期 : 輸入非日期資料"
+                    edtsign_date.Focus()
                 End Try
             Else
                 If edtsign_date.Text.Equals("") Then

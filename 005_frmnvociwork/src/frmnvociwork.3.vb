@@ -96,6 +96,7 @@ Partial Public Class frmnvociWork
                 MessageBox.Show(ex.Message)
             Finally
                 frm.Close()
+                frm.Dispose()
                 frm = Nothing
                 Me.Show()
             End Try
@@ -118,6 +119,7 @@ Partial Public Class frmnvociWork
                     MessageBox.Show(ex.Message)
                 Finally
                     frm.Close()
+                    frm.Dispose()
                     frm = Nothing
                     Me.Show()
                 End Try
@@ -256,10 +258,14 @@ Partial Public Class frmnvociWork
                 '再查詢帳號是否已登入
                 WorkCLSUNI_loginData()
                 Me.Text = "營造業承攬工程系統主畫面  版本號 :" & sVer & "   營造廠名稱: " & CLSUNI_NAME
+            Else
+                '取消查詢: 再鎖定目前的營造業
+                WorkCLSUNI_loginData()
             End If
         Catch ex As Exception
             MessageBox.Show("錯誤訊息 : " & ex.ToString, APP_NAME, MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
+            frm.Dispose()
             frm = Nothing
         End Try
     End Sub
@@ -424,6 +430,7 @@ Partial Public Class frmnvociWork
         Catch ex As Exception
             MessageBox.Show("錯誤訊息 : " & ex.ToString, APP_NAME, MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
+            frm.Dispose()
             frm = Nothing
         End Try
     End Sub
@@ -477,6 +484,7 @@ Partial Public Class frmnvociWork
                 MessageBox.Show(ex.Message)
             Finally
                 frm.Close()
+                frm.Dispose()
                 frm = Nothing
                 Me.Show()
             End Try

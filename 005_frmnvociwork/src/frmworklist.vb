@@ -314,9 +314,9 @@ Public Class frmworklist
                 EdtYYYMM.Focus()
             End If
         End If
-        If Msg.Equals("") = True Then   '檢查估驗日期(100年01月)是否已存在
+        If Msg.Equals("") = True Then   '檢查估驗日期是否已存在
             If CheckYYYMM() = False Then
-                Msg = "估驗日期(100年01月)已存在,請勿重複輸入"
+                Msg = "估驗日期(" + EdtYYYMM.Text + ")已存在,請勿重複輸入"
                 EdtYYYMM.Focus()
             End If
         End If
@@ -627,7 +627,7 @@ Public Class frmworklist
         Try
             Dim iCount = 0
             For Each cRow As DataRow In MyDataView.Table.Rows
-                If cRow.Item("估驗日期").ToString = "10001" Then
+                If cRow.Item("估驗日期").ToString = EdtYYYMM.Text Then
                     iCount = iCount + 1
                 End If
             Next
@@ -660,6 +660,7 @@ Public Class frmworklist
                     MessageBox.Show("發票檔案上傳成功", APP_NAME, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Else
                     edtCHECKUPFILE.Text = ""
+                    MessageBox.Show("發票檔案上傳失敗 : " + sMsg, APP_NAME, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
                 ' The upload then runs the save path. In update mode, Call_TxtToTableRows writes
                 ' the upload flag into the row. The save still asks for confirmation and can be
@@ -698,9 +699,9 @@ Public Class frmworklist
     Private Sub EdtYYYMM_LostFocus(sender As Object, e As EventArgs) Handles EdtYYYMM.LostFocus
         Dim ENDYYYMM As String
         Dim todayDate As DateTime = DateTime.Now
-        ' On leaving the field, months after ROC year plus "05" are cleared. For example, 2024
-        ' gives "11305".
-        ENDYYYMM = CStr(CInt(todayDate.Year.ToString) - 1911) + "05"
+        ' On leaving the field, months after ROC year plus "06" are cleared, as CheckDate refuses
+        ' them. For example, 2024 gives "11306".
+        ENDYYYMM = CStr(CInt(todayDate.Year.ToString) - 1911) + "06"
         If EdtYYYMM.Text > ENDYYYMM Then
             MessageBox.Show("估驗日期  :" + EdtYYYMM.Text + " 非此次申報發票資料", APP_NAME, MessageBoxButtons.OK, MessageBoxIcon.Information)
             EdtYYYMM.Text = ""
