@@ -248,31 +248,31 @@ Public Class PrintQueryWorkALL
                             s_WORKNAME = ""
                         End If
 
-                        If JS(i).Item("MONEY_A") IsNot Nothing Then
+                        If JS(i).Item("MONEY_A") IsNot Nothing AndAlso JS(i).Item("MONEY_A").ToString <> "" Then
                             s_MONEY_A = JS(i).Item("MONEY_A").ToString
                         Else
                             s_MONEY_A = "0"
                         End If
 
-                        If JS(i).Item("MONEY_B") IsNot Nothing Then
+                        If JS(i).Item("MONEY_B") IsNot Nothing AndAlso JS(i).Item("MONEY_B").ToString <> "" Then
                             s_MONEY_B = JS(i).Item("MONEY_B").ToString
                         Else
                             s_MONEY_B = "0"
                         End If
 
-                        If JS(i).Item("MONEY_C") IsNot Nothing Then
+                        If JS(i).Item("MONEY_C") IsNot Nothing AndAlso JS(i).Item("MONEY_C").ToString <> "" Then
                             s_MONEY_C = JS(i).Item("MONEY_C").ToString
                         Else
                             s_MONEY_C = "0"
                         End If
 
-                        If JS(i).Item("MONEY_D") IsNot Nothing Then
+                        If JS(i).Item("MONEY_D") IsNot Nothing AndAlso JS(i).Item("MONEY_D").ToString <> "" Then
                             s_MONEY_D = JS(i).Item("MONEY_D").ToString
                         Else
                             s_MONEY_D = "0"
                         End If
 
-                        If JS(i).Item("MON_HIST_ALL") IsNot Nothing Then
+                        If JS(i).Item("MON_HIST_ALL") IsNot Nothing AndAlso JS(i).Item("MON_HIST_ALL").ToString <> "" Then
                             s_MON_HIST_ALL = JS(i).Item("MON_HIST_ALL").ToString
                         Else
                             s_MON_HIST_ALL = "0"
@@ -299,10 +299,6 @@ Public Class PrintQueryWorkALL
                         ' E=750.
                         s_MONEY_A = CDbl(s_MONEY_A) + CDbl(s_MON_HIST_ALL)
                         s_MONEY_E = CDbl(s_MONEY_A) - CDbl(s_MONEY_B) - CDbl(s_MONEY_C) - CDbl(s_MONEY_D)
-                        ' SUME is carried across rows, so each row shows the SUMAE total plus the
-                        ' MON_HIST_ALL of this and every earlier row. Only the last row holds the
-                        ' full figure.
-                        SUME = CStr(SUME + CDbl(s_MON_HIST_ALL))
 
                         ' Values are matched to columns by position, not name, so this argument
                         ' order and the column order in SetDataGridPrivate_CLSWork_T_ALL must
@@ -350,41 +346,40 @@ Public Class PrintQueryWorkALL
         For i = 0 To JS.Count - 1
             If JS(i).Item("FINISHED").ToString = "0" Then
                 If JS(i).Item("SENDED").ToString = "1" Or JS(i).Item("SENDED").ToString = "3" Then
-                    If JS(i).Item("MONEY_A") IsNot Nothing Then
+                    If JS(i).Item("MONEY_A") IsNot Nothing AndAlso JS(i).Item("MONEY_A").ToString <> "" Then
                         s_MONEY_A = CDbl(JS(i).Item("MONEY_A"))
                     Else
                         s_MONEY_A = 0
                     End If
 
-                    If JS(i).Item("MONEY_B") IsNot Nothing Then
+                    If JS(i).Item("MONEY_B") IsNot Nothing AndAlso JS(i).Item("MONEY_B").ToString <> "" Then
                         s_MONEY_B = CDbl(JS(i).Item("MONEY_B"))
                     Else
                         s_MONEY_B = 0
                     End If
 
-                    If JS(i).Item("MONEY_C") IsNot Nothing Then
+                    If JS(i).Item("MONEY_C") IsNot Nothing AndAlso JS(i).Item("MONEY_C").ToString <> "" Then
                         s_MONEY_C = CDbl(JS(i).Item("MONEY_C"))
                     Else
                         s_MONEY_C = 0
                     End If
 
-                    If JS(i).Item("MONEY_D") IsNot Nothing Then
+                    If JS(i).Item("MONEY_D") IsNot Nothing AndAlso JS(i).Item("MONEY_D").ToString <> "" Then
                         s_MONEY_D = CDbl(JS(i).Item("MONEY_D"))
                     Else
                         s_MONEY_D = 0
                     End If
 
-                    If JS(i).Item("MON_HIST_ALL") IsNot Nothing Then
+                    If JS(i).Item("MON_HIST_ALL") IsNot Nothing AndAlso JS(i).Item("MON_HIST_ALL").ToString <> "" Then
                         s_MON_HIST_ALL = JS(i).Item("MON_HIST_ALL").ToString
                     Else
                         s_MON_HIST_ALL = "0"
                     End If
 
-                    ' SUMA includes MON_HIST_ALL, but SUME here uses A without it. In the example
-                    ' above SUME gains 550 here, and the missing 200 is added row by row in the
-                    ' caller.
+                    ' SUMA and SUME both include MON_HIST_ALL, so every row carries the full totals.
+                    ' In the example above SUME gains 750.
                     SUMA = SUMA + s_MONEY_A + s_MON_HIST_ALL
-                    SUME = SUME + (s_MONEY_A - s_MONEY_B - s_MONEY_C - s_MONEY_D)
+                    SUME = SUME + (s_MONEY_A + s_MON_HIST_ALL - s_MONEY_B - s_MONEY_C - s_MONEY_D)
                 End If
             End If
         Next
@@ -416,7 +411,7 @@ Public Class PrintQueryWorkALL
                 s_CLSWORKVAL = "0"
             End If
             If JS(i).Item("CLSDAT") IsNot Nothing Then
-                s_CLSDAT = JS(i).Item("CLSDAT")
+                s_CLSDAT = JS(i).Item("CLSDAT").ToString
                 If s_CLSDAT.Length = 0 Then
                     s_CLSDAT = ""
                 Else

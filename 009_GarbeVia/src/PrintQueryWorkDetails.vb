@@ -143,9 +143,8 @@ Public Class PrintQueryWorkDetails
                 m_MONEY = 0
             End If
             ' MONTYPE "0" adds and any other value subtracts. Example: add 200000 and reduce 50000
-            ' gives a net of 150000. MONTYPE is read unguarded here, so each element must carry
-            ' it.
-            If JS(i)("MONTYPE").ToString.Equals("0") Then
+            ' gives a net of 150000. A missing MONTYPE adds, as 0-追加 does in QueryCLSMON_HIST.
+            If JS(i)("MONTYPE") Is Nothing OrElse JS(i)("MONTYPE").ToString.Equals("0") Then
                 s_MONEYClerical = s_MONEYClerical + m_MONEY
             Else
                 s_MONEYClerical = s_MONEYClerical - m_MONEY
@@ -240,9 +239,8 @@ Public Class PrintQueryWorkDetails
                     s_SEQ = ""
                 End If
                 If JS(i)("COMMENCE_DATE") IsNot Nothing Then
-                    ' A present but JSON null value converts to Nothing here, and Length then
-                    ' throws. Only an absent key or an empty string gives a blank date.
-                    s_COMMENCE_DATE = JS(i)("COMMENCE_DATE")
+                    ' An absent key, an empty string or a JSON null value gives a blank date.
+                    s_COMMENCE_DATE = JS(i)("COMMENCE_DATE").ToString
                     If s_COMMENCE_DATE.Length = 0 Then
                         s_COMMENCE_DATE = ""
                     Else
@@ -268,7 +266,7 @@ Public Class PrintQueryWorkDetails
                     End If
                 End If
                 If JS(i)("PRE_COMPLETE_DATE") IsNot Nothing Then
-                    s_PRE_COMPLETE_DATE = JS(i)("PRE_COMPLETE_DATE")
+                    s_PRE_COMPLETE_DATE = JS(i)("PRE_COMPLETE_DATE").ToString
                     If s_PRE_COMPLETE_DATE.Length = 0 Then
                         s_PRE_COMPLETE_DATE = ""
                     Else
@@ -436,9 +434,8 @@ Public Class PrintQueryWorkDetails
         MyDataColumn = New DataColumn()
         MyDataColumn.DataType = System.Type.GetType("System.Double")
         MyDataColumn.ColumnName = "結款金額"
-        ' This column is computed by the table from the other columns. Example: 契約金額 1000000, 非屬
-        ' 100000, 轉交 20000, 已估驗 300000 gives 580000.
-        MyDataColumn.Expression = "契約金額 - 非屬營造業營業範圍之承攬金額 - 轉交金額 - 已估驗金額"
+        ' Holds s_MONEYPay, which takes in the budget change. Example: 契約金額 1000000, 增加預算 50000,
+        ' 非屬 100000, 轉交 20000, 已估驗 300000 gives 630000.
         MyTable.Columns.Add(MyDataColumn)
 
         '增加預算金額
@@ -545,7 +542,7 @@ Public Class PrintQueryWorkDetails
         For i1 = 0 To JS1.Count - 1
 
             If JS1(i1)("SENDED").ToString.Substring(0, 1) = "2" Then
-                If JS1(i1)("MONEY") IsNot Nothing Then
+                If JS1(i1)("MONEY") IsNot Nothing AndAlso JS1(i1)("MONEY").ToString <> "" Then
                     If s_verifyMoneyAll = 0 Then
                         s_verifyMoneyAll = JS1(i1)("MONEY")
                     Else
@@ -555,7 +552,7 @@ Public Class PrintQueryWorkDetails
                     End If
 
                 Else
-                    s_verifyMoneyAll = 0
+                    '無估驗金額不累計
 
                 End If
             End If
@@ -574,7 +571,7 @@ Public Class PrintQueryWorkDetails
                     ' is no SENDED "2" total. Each matched element overwrites it, so the last
                     ' matched element decides.
                     If JS1(i1)("YYYMM") = "10001" Then
-                        If JS1(i1)("MONEY") IsNot Nothing Then
+                        If JS1(i1)("MONEY") IsNot Nothing AndAlso JS1(i1)("MONEY").ToString <> "" Then
                             s_MONEYMinUf = JS1(i1)("MONEY")
                         Else
                             s_MONEYMinUf = 0
@@ -598,7 +595,7 @@ Public Class PrintQueryWorkDetails
                 Else
                     s_YYYMM = ""
                 End If
-                If JS1(i1)("MONEY") IsNot Nothing Then
+                If JS1(i1)("MONEY") IsNot Nothing AndAlso JS1(i1)("MONEY").ToString <> "" Then
                     s_MONEY = JS1(i1)("MONEY")
                 Else
                     s_MONEY = 0
@@ -657,22 +654,22 @@ Public Class PrintQueryWorkDetails
                         Else
                             s_WORKAREA = ""
                         End If
-                        If JS(i)("MONEY_A") IsNot Nothing Then
+                        If JS(i)("MONEY_A") IsNot Nothing AndAlso JS(i)("MONEY_A").ToString <> "" Then
                             MONEY_A = JS(i)("MONEY_A")
                         Else
                             MONEY_A = 0
                         End If
-                        If JS(i)("MONEY_B") IsNot Nothing Then
+                        If JS(i)("MONEY_B") IsNot Nothing AndAlso JS(i)("MONEY_B").ToString <> "" Then
                             MONEY_B = JS(i)("MONEY_B")
                         Else
                             MONEY_B = 0
                         End If
-                        If JS(i)("MONEY_C") IsNot Nothing Then
+                        If JS(i)("MONEY_C") IsNot Nothing AndAlso JS(i)("MONEY_C").ToString <> "" Then
                             MONEY_C = JS(i)("MONEY_C")
                         Else
                             MONEY_C = 0
                         End If
-                        If JS(i)("MONEY_D") IsNot Nothing Then
+                        If JS(i)("MONEY_D") IsNot Nothing AndAlso JS(i)("MONEY_D").ToString <> "" Then
                             MONEY_D = JS(i)("MONEY_D")
                         Else
                             MONEY_D = 0
@@ -689,9 +686,9 @@ Public Class PrintQueryWorkDetails
                             s_p04_NAME = ""
                         End If
                         If JS(i)("COMMENCE_DATE") IsNot Nothing Then
-                            ' A start date that is missing or empty prints as 未開工. The other dates
-                            ' print as blank.
-                            s_COMMENCE_DATE = JS(i)("COMMENCE_DATE")
+                            ' A start date that is missing, null or empty prints as 未開工. The other
+                            ' dates print as blank.
+                            s_COMMENCE_DATE = JS(i)("COMMENCE_DATE").ToString
                             If s_COMMENCE_DATE.Length = 0 Then
                                 s_COMMENCE_DATE = "未開工"
                             Else
@@ -702,7 +699,7 @@ Public Class PrintQueryWorkDetails
                             s_COMMENCE_DATE = "未開工"
                         End If
                         If JS(i)("PRE_COMPLETE_DATE") IsNot Nothing Then
-                            s_PRE_COMPLETE_DATE = JS(i)("PRE_COMPLETE_DATE")
+                            s_PRE_COMPLETE_DATE = JS(i)("PRE_COMPLETE_DATE").ToString
                             If s_PRE_COMPLETE_DATE.Length = 0 Then
                                 s_PRE_COMPLETE_DATE = ""
                             Else
@@ -713,7 +710,7 @@ Public Class PrintQueryWorkDetails
                             s_PRE_COMPLETE_DATE = ""
                         End If
                         If JS(i)("COMPLETE_DATE") IsNot Nothing Then
-                            s_COMPLETE_DATE = JS(i)("COMPLETE_DATE")
+                            s_COMPLETE_DATE = JS(i)("COMPLETE_DATE").ToString
                             If s_COMPLETE_DATE.Length = 0 Then
                                 s_COMPLETE_DATE = ""
                             Else
@@ -725,7 +722,7 @@ Public Class PrintQueryWorkDetails
                         End If
 
                         If JS(i)("VALID_MONTH") IsNot Nothing Then
-                            s_VALID_MONTH = JS(i)("VALID_MONTH")
+                            s_VALID_MONTH = JS(i)("VALID_MONTH").ToString
                             If s_VALID_MONTH.Length = 0 Then
                                 s_VALID_MONTH = ""
                             Else
@@ -737,7 +734,7 @@ Public Class PrintQueryWorkDetails
                         End If
 
                         If JS(i)("SIGN_DATE") IsNot Nothing Then
-                            s_SIGN_DATE = JS(i)("SIGN_DATE")
+                            s_SIGN_DATE = JS(i)("SIGN_DATE").ToString
                             If s_SIGN_DATE.Length = 0 Then
                                 s_SIGN_DATE = ""
                             Else
@@ -756,9 +753,9 @@ Public Class PrintQueryWorkDetails
                             s_PRICE = "0"
                         End If
 
-                        ' A missing MON_HIST_ALL defaults to "0", because the value is used in
-                        ' arithmetic and in Double columns below.
-                        If JS(i)("MON_HIST_ALL") IsNot Nothing Then
+                        ' A missing, null or empty MON_HIST_ALL defaults to "0", because the value is
+                        ' used in arithmetic and in Double columns below.
+                        If JS(i)("MON_HIST_ALL") IsNot Nothing AndAlso JS(i)("MON_HIST_ALL").ToString <> "" Then
                             s_MON_HIST_ALL = JS(i)("MON_HIST_ALL").ToString
                         Else
                             s_MON_HIST_ALL = "0"
@@ -882,22 +879,22 @@ Public Class PrintQueryWorkDetails
                     Else
                         s_WORKAREA = ""
                     End If
-                    If JS(i)("MONEY_A") IsNot Nothing Then
+                    If JS(i)("MONEY_A") IsNot Nothing AndAlso JS(i)("MONEY_A").ToString <> "" Then
                         MONEY_A = JS(i)("MONEY_A")
                     Else
                         MONEY_A = 0
                     End If
-                    If JS(i)("MONEY_B") IsNot Nothing Then
+                    If JS(i)("MONEY_B") IsNot Nothing AndAlso JS(i)("MONEY_B").ToString <> "" Then
                         MONEY_B = JS(i)("MONEY_B")
                     Else
                         MONEY_B = 0
                     End If
-                    If JS(i)("MONEY_C") IsNot Nothing Then
+                    If JS(i)("MONEY_C") IsNot Nothing AndAlso JS(i)("MONEY_C").ToString <> "" Then
                         MONEY_C = JS(i)("MONEY_C")
                     Else
                         MONEY_C = 0
                     End If
-                    If JS(i)("MONEY_D") IsNot Nothing Then
+                    If JS(i)("MONEY_D") IsNot Nothing AndAlso JS(i)("MONEY_D").ToString <> "" Then
                         MONEY_D = JS(i)("MONEY_D")
                     Else
                         MONEY_D = 0
@@ -914,7 +911,7 @@ Public Class PrintQueryWorkDetails
                         s_p04_NAME = ""
                     End If
                     If JS(i)("COMMENCE_DATE") IsNot Nothing Then
-                        s_COMMENCE_DATE = JS(i)("COMMENCE_DATE")
+                        s_COMMENCE_DATE = JS(i)("COMMENCE_DATE").ToString
                         If s_COMMENCE_DATE.Length = 0 Then
                             s_COMMENCE_DATE = ""
                         Else
@@ -925,7 +922,7 @@ Public Class PrintQueryWorkDetails
                         s_COMMENCE_DATE = ""
                     End If
                     If JS(i)("PRE_COMPLETE_DATE") IsNot Nothing Then
-                        s_PRE_COMPLETE_DATE = JS(i)("PRE_COMPLETE_DATE")
+                        s_PRE_COMPLETE_DATE = JS(i)("PRE_COMPLETE_DATE").ToString
                         If s_PRE_COMPLETE_DATE.Length = 0 Then
                             s_PRE_COMPLETE_DATE = ""
                         Else
@@ -936,7 +933,7 @@ Public Class PrintQueryWorkDetails
                         s_PRE_COMPLETE_DATE = ""
                     End If
                     If JS(i)("COMPLETE_DATE") IsNot Nothing Then
-                        s_COMPLETE_DATE = JS(i)("COMPLETE_DATE")
+                        s_COMPLETE_DATE = JS(i)("COMPLETE_DATE").ToString
                         If s_COMPLETE_DATE.Length = 0 Then
                             s_COMPLETE_DATE = ""
                         Else
@@ -948,7 +945,7 @@ Public Class PrintQueryWorkDetails
                     End If
 
                     If JS(i)("VALID_MONTH") IsNot Nothing Then
-                        s_VALID_MONTH = JS(i)("VALID_MONTH")
+                        s_VALID_MONTH = JS(i)("VALID_MONTH").ToString
                         If s_VALID_MONTH.Length = 0 Then
                             s_VALID_MONTH = ""
                         Else
@@ -960,7 +957,7 @@ Public Class PrintQueryWorkDetails
                     End If
 
                     If JS(i)("SIGN_DATE") IsNot Nothing Then
-                        s_SIGN_DATE = JS(i)("SIGN_DATE")
+                        s_SIGN_DATE = JS(i)("SIGN_DATE").ToString
                         If s_SIGN_DATE.Length = 0 Then
                             s_SIGN_DATE = ""
                         Else
@@ -977,7 +974,7 @@ Public Class PrintQueryWorkDetails
                         s_PRICE = "0"
                     End If
 
-                    If JS(i)("MON_HIST_ALL") IsNot Nothing Then
+                    If JS(i)("MON_HIST_ALL") IsNot Nothing AndAlso JS(i)("MON_HIST_ALL").ToString <> "" Then
                         s_MON_HIST_ALL = JS(i)("MON_HIST_ALL").ToString
                     Else
                         s_MON_HIST_ALL = "0"
@@ -1028,7 +1025,7 @@ Public Class PrintQueryWorkDetails
                                              MONEY_D, s_p01_NAME, s_p04_NAME, s_COMMENCE_DATE, s_PRE_COMPLETE_DATE, s_COMPLETE_DATE,
                                              s_VALID_MONTH, s_SIGN_DATE,
                                              s_PRICE, s_MONEYPay,
-                                             s_MON_HIST_ALL, s_DESIGN_NAME, s_MONEYABC, "", 0, "", s_MONEYMinUf, m_WORKPAGE, s_MON_HIST_ALL_Count, s_ClsWorkList_T_MONEY, iSEQCheak, s_ORI_CLSNAM)
+                                             s_MON_HIST_ALL, s_DESIGN_NAME, s_MONEYABC, "", 0, "", s_MONEYMinUfAa, m_WORKPAGE, s_MON_HIST_ALL_Count, s_ClsWorkList_T_MONEY, iSEQCheak, s_ORI_CLSNAM)
 
             End If
         End If

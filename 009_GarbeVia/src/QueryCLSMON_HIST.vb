@@ -131,12 +131,11 @@ Public Class QueryCLSMON_HIST
                 p_SEQ = ""
             End If
             '增減金額
-            If JS(p_index)("MONEY") IsNot Nothing Then
-                ' A missing MONEY becomes an empty string, not "0", and still goes into the Double
-                ' column.
+            If JS(p_index)("MONEY") IsNot Nothing AndAlso JS(p_index)("MONEY").ToString() <> "" Then
+                ' A missing, null or empty MONEY becomes "0", which the Double column takes.
                 p_MONEY = JS(p_index)("MONEY").ToString()
             Else
-                p_MONEY = ""
+                p_MONEY = "0"
             End If
             '增減情形
             If JS(p_index)("MONTYPE") IsNot Nothing Then

@@ -195,13 +195,15 @@ Public Class QueryCLSWORKINDEXKEY
             End If
             '執照類別
             If JS(p_index)("KIND") IsNot Nothing Then
-                ' Codes 0, 1 and 2 are copied as is. A missing KIND defaults to "0".
+                ' Every code is copied as is. A missing KIND defaults to "0".
                 If JS(p_index)("KIND").ToString() = "0" Then
                     p_KIND = "0"
                 ElseIf JS(p_index)("KIND").ToString() = "1" Then
                     p_KIND = "1"
                 ElseIf JS(p_index)("KIND").ToString() = "2" Then
                     p_KIND = "2"
+                Else
+                    p_KIND = JS(p_index)("KIND").ToString()
                 End If
             Else
                 p_KIND = "0"

@@ -154,10 +154,10 @@ Public Class QueryCLSWORKLIST_T
             Else
                 S3 = ""
             End If
-            If Not JS(i).Item("MONEY") Is Nothing Then
+            If Not JS(i).Item("MONEY") Is Nothing AndAlso JS(i).Item("MONEY").ToString <> "" Then
                 S4 = JS(i).Item("MONEY").ToString
             Else
-                S4 = ""
+                S4 = "0"
             End If
 
             If Not JS(i).Item("TICKET") Is Nothing Then

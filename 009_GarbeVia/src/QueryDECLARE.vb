@@ -131,10 +131,8 @@ Public Class QueryDECLARE
         column = New DataColumn
         column.DataType = Type.GetType("System.Double")
         column.ColumnName = "結款金額"
-        ' The DataTable computes this from the named columns, so renaming any of those four
-        ' columns means editing this string. For example, 1,000,000 - 100,000 - 200,000 - 50,000 =
-        ' 650,000.
-        column.Expression = "契約金額 - 非屬營造業營業範圍之承攬金額 - 轉交金額 - 已估驗金額"
+        ' Holds pNowMoney, which takes in the amount-change total MON_HIST_ALL. For example,
+        ' 1,000,000 + 30,000 - 100,000 - 200,000 - 50,000 = 680,000.
         MyTable.Columns.Add(column)
 
         '異動次數
@@ -235,28 +233,28 @@ Public Class QueryDECLARE
                 p_WORKAREA = ""
             End If
             '契約原金額
-            If JS(p_index)("MONEY_A") IsNot Nothing Then
-                ' The "0" defaults keep CDbl below from seeing a missing amount. A key that is
-                ' present but empty or non-numeric still makes CDbl throw, which ends the whole
+            If JS(p_index)("MONEY_A") IsNot Nothing AndAlso JS(p_index)("MONEY_A").ToString() <> "" Then
+                ' The "0" defaults keep CDbl below from seeing a missing, null or empty amount. A
+                ' key that is present but non-numeric still makes CDbl throw, which ends the whole
                 ' load in the caller's Catch.
                 p_MONEY_A = JS(p_index)("MONEY_A").ToString()
             Else
                 p_MONEY_A = "0"
             End If
             '非屬營造業營業範圍之承攬
-            If JS(p_index)("MONEY_B") IsNot Nothing Then
+            If JS(p_index)("MONEY_B") IsNot Nothing AndAlso JS(p_index)("MONEY_B").ToString() <> "" Then
                 p_MONEY_B = JS(p_index)("MONEY_B").ToString()
             Else
                 p_MONEY_B = "0"
             End If
-            '已估驗金額
-            If JS(p_index)("MONEY_C") IsNot Nothing Then
+            '轉交金額
+            If JS(p_index)("MONEY_C") IsNot Nothing AndAlso JS(p_index)("MONEY_C").ToString() <> "" Then
                 p_MONEY_C = JS(p_index)("MONEY_C").ToString()
             Else
                 p_MONEY_C = "0"
             End If
-            '已轉出金額
-            If JS(p_index)("MONEY_D") IsNot Nothing Then
+            '已估驗金額
+            If JS(p_index)("MONEY_D") IsNot Nothing AndAlso JS(p_index)("MONEY_D").ToString() <> "" Then
                 p_MONEY_D = JS(p_index)("MONEY_D").ToString()
             Else
                 p_MONEY_D = "0"
@@ -331,6 +329,8 @@ Public Class QueryDECLARE
                     p_FINISHED = "2-竣工(已註記)"
                 ElseIf JS(p_index)("FINISHED").ToString() = "3" Then
                     p_FINISHED = "3-終止工程"
+                Else
+                    p_FINISHED = JS(p_index)("FINISHED").ToString()
                 End If
             Else
                 p_FINISHED = "0-施工中"
@@ -356,7 +356,7 @@ Public Class QueryDECLARE
                 p_Guid = ""
             End If
             '金額異動資料集加總
-            If JS(p_index)("MON_HIST_ALL") IsNot Nothing Then
+            If JS(p_index)("MON_HIST_ALL") IsNot Nothing AndAlso JS(p_index)("MON_HIST_ALL").ToString() <> "" Then
                 p_MON_HIST_ALL = JS(p_index)("MON_HIST_ALL").ToString()
             Else
                 p_MON_HIST_ALL = "0"
@@ -369,9 +369,9 @@ Public Class QueryDECLARE
             ' The Gregorian year minus 1911 gives the ROC year, so 2024 yields "1130531" as the
             ' cutoff.
             P_DATE = CInt(DateTime.Now.Year.ToString()) - 1911 & "0531"
-            ' Every branch assigns lock, so no row inherits the previous row's value. A missing
-            ' SIGN_DATE leaves the box unticked.
-            If JS(p_index)("SIGN_DATE") IsNot Nothing Then
+            ' Every branch assigns lock, so no row inherits the previous row's value. A missing,
+            ' null or empty SIGN_DATE leaves the box unticked.
+            If p_SIGN_DATE <> "" Then
                 ' This is a text comparison, so it orders correctly only when SIGN_DATE is also a
                 ' 7-character yyymmdd value. Dates equal to the cutoff are ticked.
                 If JS(p_index)("SIGN_DATE").ToString() <= P_DATE Then

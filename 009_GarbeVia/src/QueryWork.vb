@@ -332,24 +332,24 @@ Public Class QueryWork
             Else
                 S8 = ""
             End If
-            ' Amount fields default to "0", not "", because they feed Double columns and the sum
-            ' below, and an empty string converts to neither.
-            If Not JS(i).Item("MONEY_A") Is Nothing Then
+            ' Amount fields default to "0", not "", when missing, null or empty, because they feed
+            ' Double columns and the sum below, and an empty string converts to neither.
+            If Not JS(i).Item("MONEY_A") Is Nothing AndAlso JS(i).Item("MONEY_A").ToString <> "" Then
                 S9 = JS(i).Item("MONEY_A").ToString
             Else
                 S9 = "0"
             End If
-            If Not JS(i).Item("MONEY_B") Is Nothing Then
+            If Not JS(i).Item("MONEY_B") Is Nothing AndAlso JS(i).Item("MONEY_B").ToString <> "" Then
                 S10 = JS(i).Item("MONEY_B").ToString
             Else
                 S10 = "0"
             End If
-            If Not JS(i).Item("MONEY_C") Is Nothing Then
+            If Not JS(i).Item("MONEY_C") Is Nothing AndAlso JS(i).Item("MONEY_C").ToString <> "" Then
                 S11 = JS(i).Item("MONEY_C").ToString
             Else
                 S11 = "0"
             End If
-            If Not JS(i).Item("MONEY_D") Is Nothing Then
+            If Not JS(i).Item("MONEY_D") Is Nothing AndAlso JS(i).Item("MONEY_D").ToString <> "" Then
                 S12 = JS(i).Item("MONEY_D").ToString
             Else
                 S12 = "0"
@@ -392,7 +392,7 @@ Public Class QueryWork
             Else
                 S19 = ""
             End If
-            If Not JS(i).Item("PRICE") Is Nothing Then
+            If Not JS(i).Item("PRICE") Is Nothing AndAlso JS(i).Item("PRICE").ToString <> "" Then
                 S20 = JS(i).Item("PRICE").ToString
             Else
                 S20 = "0"
@@ -409,7 +409,8 @@ Public Class QueryWork
             End If
             '------------------------------------------------------
             If Not JS(i).Item("FINISHED") Is Nothing Then
-                ' FINISHED 0 to 3 map to their labels. A missing key shows as under construction.
+                ' FINISHED 0 to 3 map to their labels, any other value shows as it is. A missing key
+                ' shows as under construction.
                 If JS(i).Item("FINISHED").ToString = "0" Then
                     S23 = "0-施工中"
                 ElseIf JS(i).Item("FINISHED").ToString = "1" Then
@@ -418,6 +419,8 @@ Public Class QueryWork
                     S23 = "2-竣工(已註記)"
                 ElseIf JS(i).Item("FINISHED").ToString = "3" Then
                     S23 = "3-終止工程"
+                Else
+                    S23 = JS(i).Item("FINISHED").ToString
                 End If
             Else
                 S23 = "0-施工中"
@@ -487,7 +490,7 @@ Public Class QueryWork
 
             ' This is the same difference as the 結餘金額 expression: 契約金額 minus the three deductions.
             ' For example, 1000000 - 50000 - 100000 - 300000 = 550000. The "0" defaults above keep
-            ' CType from failing when an amount key is missing.
+            ' CType from failing when an amount key is missing, null or empty.
             S25 = CType(S9, Double) - CType(S10, Double) - CType(S11, Double) - CType(S12, Double)
 
             ' Values go in by position. S1 to S24 fill columns 0 to 23, S25 lands in 結餘金額 (24),

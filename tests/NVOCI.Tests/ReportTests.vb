@@ -24,7 +24,7 @@ Public Class ReportTests
     End Function
 
     '預算追加一次、追減一次 (如 frmMONEY 儲存)
-    Private Shared Sub SaveBudget(ByVal sCaseNo As String, ByVal dUp As Double, ByVal dDown As Double)
+    Friend Shared Sub SaveBudget(ByVal sCaseNo As String, ByVal dUp As Double, ByVal dDown As Double)
         Dim cWorkLib As New PelraRa.publicLib
         Dim view As DataView = EmptyView(New GarbeVia.QueryCLSMON_HIST)
         view.Table.Rows.Add("1", dUp, "0-追加", sCaseNo)
@@ -121,6 +121,7 @@ Public Class ReportTests
             SaveBudget(sCase1, 300000, 50000)
             AddWorkLines(sCase1, "", New Object() {"1", "11303", 150000, "CD12345678", "0-未送件"}, New Object() {"2", "11304", 50000, "CD12345679", "0-未送件"})
             Dim sCase2 As String = SaveCase("D45678", "總額工程二", 500000, 0, 0)
+            SaveBudget(sCase2, 60000, 10000)
             SaveCase("D45678", "未申報工程", 700000, 0, 0)
             DeclareCase("D45678", {sCase1, sCase2}, "113", "2,000,000")
             PrintFrom(dlg, run, "D45678", "丁營造有限公司")
@@ -128,15 +129,15 @@ Public Class ReportTests
         End Using
         Dim t As DataTable = run.Tables("CLSWORK_T_ALL")
         Assert.Equal({"總額工程一", "總額工程二"}, Column(t, "工程名稱"))
-        Assert.Equal({"1250000", "500000"}, Column(t, "契約金額"))
-        Assert.Equal({"250000", "0"}, Column(t, "增加預算金額"))
+        Assert.Equal({"1250000", "550000"}, Column(t, "契約金額"))
+        Assert.Equal({"250000", "50000"}, Column(t, "增加預算金額"))
         Assert.Equal({"200000", "0"}, Column(t, "已估驗金額"))
-        Assert.Equal({"900000", "500000"}, Column(t, "結款金額"))
-        Assert.Equal({"1750000", "1750000"}, Column(t, "合計A"))
-        Assert.Equal("1400000", t.Rows(1)("合計E").ToString())
+        Assert.Equal({"900000", "550000"}, Column(t, "結款金額"))
+        Assert.Equal({"1800000", "1800000"}, Column(t, "合計A"))
+        Assert.Equal({"1450000", "1450000"}, Column(t, "合計E"))
         Assert.Equal("(1  P.12)", t.Rows(0)("承攬工程手冊頁數").ToString())
         Dim last As DataRow = t.Rows(1)
-        Assert.Equal({"113", "1400000", "2000000", "40000000", "113年05月31日"},
+        Assert.Equal({"113", "1450000", "2000000", "40000000", "113年05月31日"},
                      {last("申報年度").ToString(), last("結餘金額累計").ToString(), last("淨值").ToString(), last("營造業可承攬總額").ToString(), last("結算日期").ToString()})
         Assert.Contains("工程及工程變更追加減帳務總額結算表", run.Text)
         Assert.Contains("工程名稱：總額工程一  契約金額：1250000", run.Text)
@@ -206,6 +207,7 @@ Public Class ReportTests
             Assert.Equal({"0", "1550000", "1300000"}, Column(d, "未估驗金額"))
             Assert.All(Column(d, "已估驗金額"), Sub(x) Assert.Equal("650000", x))
             Assert.All(Column(d, "ABC金額"), Sub(x) Assert.Equal("1950000", x))
+            Assert.All(Column(d, "結款金額"), Sub(x) Assert.Equal("1300000", x))
         Next
         Dim m As DataTable = run.Tables("CLSWORK_T_DetailsMONEY")
         Assert.Equal({"第 1 次追加", "第 2 次追減", "預算追加減合計", "變更後契約金額"}, Column(m, "SEQ"))
@@ -221,12 +223,16 @@ Public Class ReportTests
     <Fact>
     Public Sub AccountDetails_PrintScreen_TakesTheRecognisedLinesOffAndUsesTheNoBudgetLayout()
         Dim run As New PrintRun With {.Button = "Button3", .Names = {"CLSWORK_T_Details", "CLSWORK_T_DetailsMONEY", "CLSWORKINDEXKEY_Q"}}
+        Dim bare As New PrintRun With {.Button = "Button3", .Names = {"CLSWORK_T_Details"}}
         Using dlg As New Dialogs
             Dim sCaseNo As String = SaveCase("A12345", "已認列工程", 1000000, 0, 0)
             AddWorkLines(sCaseNo, "", New Object() {"1", "11201", 100000, "EF12345678", "2-已鎖定"}, New Object() {"2", "11303", 300000, "EF12345679", "0-未送件"})
             PrintFrom(dlg, run, "A12345", "甲營造有限公司", sCaseNo)
+            '尚無估驗的案件只有表頭列,其未估驗金額為契約金額扣除非屬與轉交金額
+            PrintFrom(dlg, bare, "A12345", "甲營造有限公司", SaveCase("A12345", "未估驗工程", 800000, 100000, 0))
             Assert.Empty(dlg.Shown)
         End Using
+        Assert.Equal({"700000"}, Column(bare.Tables("CLSWORK_T_Details"), "未估驗金額"))
         Dim d As DataTable = run.Tables("CLSWORK_T_Details")
         Assert.Equal({"", "EF12345679"}, Column(d, "統一發票號碼"))
         Assert.Equal({"100000", "600000"}, Column(d, "未估驗金額"))
@@ -235,6 +241,26 @@ Public Class ReportTests
         Assert.Equal({"未開工"}, Column(run.Tables("CLSWORKINDEXKEY_Q"), "COMMENCE_DATE"))
         Assert.DoesNotContain("MONTYPE", run.Text)
         Assert.Contains("序號：1  估驗日期：113年03月  估驗金額：300000", run.Text)
+    End Sub
+
+    ''' <summary>
+    ''' The dates of a case not yet started, which the server sends as null (the stand-in leaves them out, so the list
+    ''' files are written here): the 帳務明細表's readers print them as 未開工 or blank.
+    ''' </summary>
+    <Fact>
+    Public Sub AccountDetails_ReadsTheNullDatesOfACaseNotStarted()
+        Dim Write = Sub(sName As String, sJson As String) File.WriteAllText(Path.Combine(Application.StartupPath, "TempQueryDownload", sName & ".txt"), sJson, Encoding.Default)
+        Directory.CreateDirectory(Path.Combine(Application.StartupPath, "TempQueryDownload"))
+        Write("nulldates_case", "[{""CASENO"":""1130000099"",""MONEY_A"":""500000"",""COMMENCE_DATE"":null,""COMPLETE_DATE"":null}]")
+        Write("nulldates_lines", "[{""SEQ"":""1"",""YYYMM"":""11303"",""MONEY"":""100000"",""SENDED"":""0""}]")
+        Write("nulldates_keys", "[{""SEQ"":""1"",""COMMENCE_DATE"":null,""PRE_COMPLETE_DATE"":null}]")
+        Using dlg As New Dialogs
+            Dim c As New GarbeVia.PrintQueryWorkDetails
+            Dim d As DataRow = c.PrintWorkDetails(Nothing, "nulldates_case", 0, "nulldates_lines", "0", "0", "0-未送件", "0").Rows(0)
+            Dim k As DataRow = c.PrintWorkDetailsgetCLSWORKINDEXKEY_Q("nulldates_keys").Rows(0)
+            Assert.Empty(dlg.Shown)
+            Assert.Equal({"未開工", "", "", ""}, {d("開工日期"), d("實際竣工日期"), k("COMMENCE_DATE"), k("PRE_COMPLETE_DATE")}.Select(Function(v) v.ToString()))
+        End Using
     End Sub
 
     <Fact>
