@@ -98,17 +98,21 @@ Public Class frmPrint
 
             Dim CLSNAME As String = ""
             Dim CLSCASENO As String = ""
+            Dim bFailed As Boolean = False, sFailMsg As String = ""
 
             CLSCASENO = cWorkLib.SetJsonDataParam1Result("getCLSWORKCLSNATURE", WorkCASENO, sstatus, smsg)
+            If sstatus <> "Y" Then bFailed = True : sFailMsg = smsg
 
             CLSNAME = cWorkLib.SetJsonDataParam1Result("getCLIS_word", WorkCLSUNI, sstatus, smsg)
+            If sstatus <> "Y" Then bFailed = True : sFailMsg = smsg
             PrintTableWork = cPrintQueryWork.PrintWork(PrintDataGridView, sDataFileName, curRowIndex, CLSNAME, CLSCASENO)
 
             sDataFileName1 = cWorkLib.GetDataFileName(WorkCASENO) + "getCLSWORKINDEXKEY_Q"
             cWorkLib.SetJsonDataParam2("getCLSWORKINDEXKEY_Q", sDataFileName1, WorkCASENO, sstatus, smsg)
 
-            ' sstatus and smsg are overwritten by every service call, so this tests only the
-            ' getCLSWORKINDEXKEY_Q call just above.
+            ' sstatus and smsg are overwritten by every service call, so a failure of an earlier
+            ' call is kept aside and stands for the whole sequence here.
+            If bFailed Then sstatus = "N" : smsg = sFailMsg
             If sstatus.Equals("Y") Then
 
                 ' The data file is passed through CallZipText before any query class reads it.
@@ -145,6 +149,7 @@ Public Class frmPrint
 
                 Finally
                     frmpre.Close()
+                    frmpre.Dispose()
                     frmpre = Nothing
                     Me.Show()
                 End Try
@@ -152,6 +157,8 @@ Public Class frmPrint
                 report.Dispose()
                 ds = Nothing
                 ds1 = Nothing
+            Else
+                MessageBox.Show("錯誤訊息 : " & smsg, APP_NAME, MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
 
         Else
@@ -213,6 +220,7 @@ Public Class frmPrint
 
                 Finally
                     frmpre.Close()
+                    frmpre.Dispose()
                     frmpre = Nothing
                     Me.Show()
 
@@ -228,6 +236,7 @@ Public Class frmPrint
             MessageBox.Show("產生報表時發生問題: " & CheckData, APP_NAME, _
                 MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
+        Button2.Cursor = Cursors.Default
 
     End Sub
 
@@ -255,21 +264,28 @@ Public Class frmPrint
                 Dim CLSWORK_T_SENDED2 As String = "0"
                 Dim PrintWorkDetailsNO As String = "0"
 
+                Dim bFailed As Boolean = False, sFailMsg As String = ""
+
                 sDataFileName1 = cWorkLib.GetDataFileName(WorkCASENO) + "getClsWorkList_T_Print"
                 cWorkLib.SetJsonDataParam2("getClsWorkList_T_Print", sDataFileName1, WorkCASENO, sstatus, smsg)
+                If sstatus <> "Y" Then bFailed = True : sFailMsg = smsg
 
                 Dim sDataFileName2 As String = cWorkLib.GetDataFileName(WorkCASENO) + "getCLSWORKINDEXKEY_Q"
                 cWorkLib.SetJsonDataParam2("getCLSWORKINDEXKEY_Q", sDataFileName2, WorkCASENO, sstatus, smsg)
+                If sstatus <> "Y" Then bFailed = True : sFailMsg = smsg
 
                 Cls_Hist_NO = cWorkLib.SetJsonDataParam1Result("getClsmon_Hist_Count", WorkCASENO, sstatus, smsg)
+                If sstatus <> "Y" Then bFailed = True : sFailMsg = smsg
 
                 CLSWORK_T_SENDED2 = cWorkLib.SetJsonDataParam1Result("getClsWorkList_T_SENDED2", WorkCASENO, sstatus, smsg)
+                If sstatus <> "Y" Then bFailed = True : sFailMsg = smsg
 
                 Dim sDataFileName3 As String = cWorkLib.GetDataFileName(WorkCASENO) + "getClsmon_Hist_Q"
                 cWorkLib.SetJsonDataParam2("getClsmon_Hist_Q", sDataFileName3, WorkCASENO, sstatus, smsg)
 
-                ' Only the status of the last call, getClsmon_Hist_Q, is tested; the four earlier
-                ' calls are not checked here.
+                ' The status of the last call, getClsmon_Hist_Q, is tested together with a failure
+                ' kept aside from the four earlier calls.
+                If bFailed Then sstatus = "N" : smsg = sFailMsg
                 If sstatus = "Y" Then
                     ' All three data files go through CallZipText before the query methods below
                     ' read them.
@@ -332,6 +348,7 @@ Public Class frmPrint
 
                     Finally
                         frmpre.Close()
+                        frmpre.Dispose()
                         frmpre = Nothing
                         Me.Show()
                     End Try
@@ -339,11 +356,13 @@ Public Class frmPrint
 
                     '-----Setting 報表列印(結束) ----
 
+                    report.Dispose()
                     ds.Dispose()
                     dsMONEY.Dispose()
                 Else
                     MessageBox.Show("錯誤訊息 : " & smsg, APP_NAME, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
+                Button3.Cursor = Cursors.Default
 
             Else
                 MessageBox.Show("此案件狀態為:" & SENDED & ",無法查看報表!!", APP_NAME, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -398,10 +417,12 @@ Public Class frmPrint
 
         Finally
             frmpre.Close()
+            frmpre.Dispose()
             frmpre = Nothing
             Me.Show()
         End Try
 
+        report.Dispose()
         ds.Dispose()
 
     End Sub

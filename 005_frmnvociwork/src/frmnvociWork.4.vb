@@ -134,6 +134,7 @@ Partial Public Class frmnvociWork
         Catch ex As Exception
             MessageBox.Show("錯誤訊息 : " & ex.ToString(), APP_NAME, MessageBoxButtons.OK, MessageBoxIcon.Information)
         Finally
+            frmCLSNATURE.Dispose()
             frmCLSNATURE = Nothing
         End Try
     End Sub
@@ -186,17 +187,23 @@ Partial Public Class frmnvociWork
             sq_WorkList_T3 = "0"
             sq_WorkList_T4 = "0"
             sError = "0"
+            Dim bFailed As Boolean = False, sFailMsg As String = ""
             sq_WorkList_T1 = cWorkLib.GetDataFileName(EdtCASENO.Text) + "getClsWorkList_T_Print"
             sq_WorklistRsp = cWorkLib.SetJsonDataParam2Result("getClsWorkList_T_Print", sq_WorkList_T1, EdtCASENO.Text, sstatus, smsg)
+            If sstatus <> "Y" Then bFailed = True : sFailMsg = smsg
 
             sq_WorkList_T5 = cWorkLib.GetDataFileName(EdtCASENO.Text) + "getCLSWORKINDEXKEY_Q"
             sq_WorklistRsp = cWorkLib.SetJsonDataParam2Result("getCLSWORKINDEXKEY_Q", sq_WorkList_T5, EdtCASENO.Text, sstatus, smsg)
+            If sstatus <> "Y" Then bFailed = True : sFailMsg = smsg
             sq_WorkList_T2 = cWorkLib.SetJsonDataParam1Result("getClsmon_Hist_Count", EdtCASENO.Text, sstatus, smsg)
+            If sstatus <> "Y" Then bFailed = True : sFailMsg = smsg
             sq_WorkList_T3 = cWorkLib.SetJsonDataParam1Result("getClsWorkList_T_SENDED2", EdtCASENO.Text, sstatus, smsg)
+            If sstatus <> "Y" Then bFailed = True : sFailMsg = smsg
             '改傳 房屋+case與timestamp作為檔名
             sq_WorkList_T4 = cWorkLib.GetDataFileName(EdtCASENO.Text) + "getClsmon_Hist_Q"
             sq_WorklistRsp = cWorkLib.SetJsonDataParam2Result("getClsmon_Hist_Q", sq_WorkList_T4, EdtCASENO.Text, sstatus, smsg)
 
+            If bFailed Then sstatus = "N" : smsg = sFailMsg
             If sstatus = "Y" Then
                 cWorkLib.CallZipText(sq_WorkList_T1)
                 cWorkLib.CallZipText(sq_WorkList_T4)
@@ -240,10 +247,12 @@ Partial Public Class frmnvociWork
                     MessageBox.Show(ex.Message)
                 Finally
                     previewForm.Close()
+                    previewForm.Dispose()
                     previewForm = Nothing
                     Me.Show()
                 End Try
 
+                report1.Dispose()
 
                 ds_Data = Nothing
                 ds_Data_Money = Nothing
@@ -262,7 +271,7 @@ Partial Public Class frmnvociWork
             Return
         End If
 
-        Shell(SystemPath + "\" + exeFile + " " + param, AppWinStyle.NormalFocus, wait)
+        Shell("""" + SystemPath + "\" + exeFile + """ " + param, AppWinStyle.NormalFocus, wait)
 
     End Sub
     Private Sub LinkLabel2_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
