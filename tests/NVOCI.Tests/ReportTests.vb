@@ -249,11 +249,9 @@ Public Class ReportTests
     ''' </summary>
     <Fact>
     Public Sub AccountDetails_ReadsTheNullDatesOfACaseNotStarted()
-        Dim Write = Sub(sName As String, sJson As String) File.WriteAllText(Path.Combine(Application.StartupPath, "TempQueryDownload", sName & ".txt"), sJson, Encoding.Default)
-        Directory.CreateDirectory(Path.Combine(Application.StartupPath, "TempQueryDownload"))
-        Write("nulldates_case", "[{""CASENO"":""1130000099"",""MONEY_A"":""500000"",""COMMENCE_DATE"":null,""COMPLETE_DATE"":null}]")
-        Write("nulldates_lines", "[{""SEQ"":""1"",""YYYMM"":""11303"",""MONEY"":""100000"",""SENDED"":""0""}]")
-        Write("nulldates_keys", "[{""SEQ"":""1"",""COMMENCE_DATE"":null,""PRE_COMPLETE_DATE"":null}]")
+        WriteListFile("nulldates_case", "[{""CASENO"":""1130000099"",""MONEY_A"":""500000"",""COMMENCE_DATE"":null,""COMPLETE_DATE"":null}]")
+        WriteListFile("nulldates_lines", "[{""SEQ"":""1"",""YYYMM"":""11303"",""MONEY"":""100000"",""SENDED"":""0""}]")
+        WriteListFile("nulldates_keys", "[{""SEQ"":""1"",""COMMENCE_DATE"":null,""PRE_COMPLETE_DATE"":null}]")
         Using dlg As New Dialogs
             Dim c As New GarbeVia.PrintQueryWorkDetails
             Dim d As DataRow = c.PrintWorkDetails(Nothing, "nulldates_case", 0, "nulldates_lines", "0", "0", "0-未送件", "0").Rows(0)
