@@ -127,8 +127,7 @@ namespace AxSCTKLib
 				throw new AxHost.InvalidActiveXStateException("CheckCertValidateByCRL", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
 			// The integer result comes straight from the control and is passed back unchanged.
-			int retVal = ocx.CheckCertValidateByCRL(certificate);
-            return retVal;
+			return ocx.CheckCertValidateByCRL(certificate);
 
 		}
 
@@ -138,8 +137,7 @@ namespace AxSCTKLib
 			{
 				throw new AxHost.InvalidActiveXStateException("CheckPinCode", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			int retVal = ocx.CheckPinCode(pin);
-            return retVal;
+			return ocx.CheckPinCode(pin);
 
 		}
 
@@ -151,8 +149,7 @@ namespace AxSCTKLib
 			}
 			// outData is filled by the control and is only meaningful as the control's return
 			// value allows.
-			int retVal = ocx.DataDecryption(inData, pin, ref outData);
-            return retVal;
+			return ocx.DataDecryption(inData, pin, ref outData);
 		}
 
 		public virtual int DataEncryption(object inData, object certificate, ref object outData)
@@ -161,8 +158,7 @@ namespace AxSCTKLib
 			{
 				throw new AxHost.InvalidActiveXStateException("DataEncryption", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			int retVal = ocx.DataEncryption(inData, certificate, ref outData);
-            return retVal;
+			return ocx.DataEncryption(inData, certificate, ref outData);
 		}
 
 		public virtual int GetCertInfo(object certificate, ref object certBaseInfo)
@@ -171,8 +167,7 @@ namespace AxSCTKLib
 			{
 				throw new AxHost.InvalidActiveXStateException("GetCertInfo", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			int retVal = ocx.GetCertInfo(certificate, ref certBaseInfo);
-            return retVal;
+			return ocx.GetCertInfo(certificate, ref certBaseInfo);
 
 		}
 
@@ -184,8 +179,7 @@ namespace AxSCTKLib
 			}
 			// credential is an output filled by the control; dataSource is passed as a 16-bit
 			// value unchanged.
-			int retVal = ocx.MakeDataCredential(dataSource, tbsData, pin, ref credential);
-            return retVal;
+			return ocx.MakeDataCredential(dataSource, tbsData, pin, ref credential);
 
 		}
 
@@ -197,8 +191,7 @@ namespace AxSCTKLib
 			}
 			// subjectDN and credTime are outputs filled by the control when it checks the
 			// credential against tbsData.
-			int retVal = ocx.VerifyDataCredential(credential, tbsData, ref subjectDN, ref credTime);
-            return retVal;
+			return ocx.VerifyDataCredential(credential, tbsData, ref subjectDN, ref credTime);
 
 		}
 
@@ -209,8 +202,7 @@ namespace AxSCTKLib
 				throw new AxHost.InvalidActiveXStateException("GetCertFromICCard", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
 			// certificate and icCardID are outputs; certNum goes to the control unchanged.
-			int retVal = ocx.GetCertFromICCard(certNum, ref certificate, ref icCardID);
-            return retVal;
+			return ocx.GetCertFromICCard(certNum, ref certificate, ref icCardID);
 
 		}
 
