@@ -9,7 +9,7 @@ set -eo pipefail
 cd "$(dirname "$0")"
 port="${NVOCI_PORT:-18080}"; serial="${1:-1001}"; pin="${2:-1234}"; issuer="${3:-內政部憑證管理中心}"
 dotnet build NVOCI.slnx -v q -nologo -clp:ErrorsOnly
-app=008_NVOCIMain/src/bin/Debug/net48
+app=NVOCI_Main/bin/Debug/net48
 mono stubs/NvociServer/bin/Debug/net48/NvociServer.exe "$port" > "$app/nvociserver.log" 2>&1 &
 server=$!
 trap 'kill $server 2>/dev/null' EXIT
