@@ -26,7 +26,7 @@ namespace SCTKLib
     /// The class and its members are resolved through COM at run time from this CLSID. Creating it
     /// fails unless the component is registered on the machine.
     /// </summary>
-    [ComImport, Guid("BC6CA137-0C5C-4850-AE73-5AB35BD1DB8A"), TypeLibType((short) 0x22), ClassInterface((short) 0), ComSourceInterfaces("SCTKLib._DSCTKEvents\0\0")]
+    [ComImport, Guid("BC6CA137-0C5C-4850-AE73-5AB35BD1DB8A"), TypeLibType(TypeLibTypeFlags.FCanCreate | TypeLibTypeFlags.FControl), ClassInterface(ClassInterfaceType.None), ComSourceInterfaces("SCTKLib._DSCTKEvents\0\0")]
     public class SCTKClass : _DSCTK, SCTK, _DSCTKEvents_Event
     {
         [DispId(1)]
@@ -71,11 +71,11 @@ namespace SCTKLib
     }
 
     /// <summary>
-    /// Dispatch-only interface: InterfaceType 2 is InterfaceIsIDispatch, so calls go through
+    /// Dispatch-only interface (InterfaceIsIDispatch): calls go through
     /// IDispatch::Invoke by the DispId values, not by vtable slot order. Each DispId must match the
     /// component's type library, while the order of members here does not matter.
     /// </summary>
-    [ComImport, Guid("33E89B69-C1E7-4001-A0D9-67ACC8310716"), InterfaceType((short) 2), TypeLibType((short) 0x1010)]
+    [ComImport, Guid("33E89B69-C1E7-4001-A0D9-67ACC8310716"), InterfaceType(ComInterfaceType.InterfaceIsIDispatch), TypeLibType(TypeLibTypeFlags.FHidden | TypeLibTypeFlags.FDispatchable)]
     public interface _DSCTK
     {
         [DispId(1)]
@@ -107,7 +107,7 @@ namespace SCTKLib
     /// <summary>
     /// The control's event (source) dispinterface; the control raises no events that this program handles.
     /// </summary>
-    [ComImport, Guid("140AFF55-F62B-42C1-A042-D79E97494F4B"), InterfaceType((short) 2), TypeLibType((short) 0x1000)]
+    [ComImport, Guid("140AFF55-F62B-42C1-A042-D79E97494F4B"), InterfaceType(ComInterfaceType.InterfaceIsIDispatch), TypeLibType(TypeLibTypeFlags.FDispatchable)]
     public interface _DSCTKEvents
     {
     }
@@ -123,7 +123,7 @@ namespace SCTKLib
     /// <summary>
     /// The .NET event side of _DSCTKEvents; empty like its source interface.
     /// </summary>
-    [ComVisible(false), TypeLibType((short) 0x10)]
+    [ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
     public interface _DSCTKEvents_Event
     {
     }
