@@ -170,13 +170,13 @@ Public Class frmMONEY
         FirstSetDataBindings = True
     End Sub
     ''' <summary>
-    ''' iColumn is used as a row index into Table.Rows.
+    ''' iRow is an index into Table.Rows, not into the view.
     ''' </summary>
-    Sub Call_TxtToTableRows(iColumn As Integer)
-        MyDataView.Table.Rows(iColumn)("增減情形") = CombMONEYTYPE.Text
-        MyDataView.Table.Rows(iColumn)("增減金額") = EdtMONEY.Text
-        MyDataView.Table.Rows(iColumn)("案件編號") = EdtCASENO.Text
-        MyDataView.Table.Rows(iColumn)("序號") = EdtSEQ.Text
+    Sub Call_TxtToTableRows(iRow As Integer)
+        MyDataView.Table.Rows(iRow)("增減情形") = CombMONEYTYPE.Text
+        MyDataView.Table.Rows(iRow)("增減金額") = EdtMONEY.Text
+        MyDataView.Table.Rows(iRow)("案件編號") = EdtCASENO.Text
+        MyDataView.Table.Rows(iRow)("序號") = EdtSEQ.Text
     End Sub
     Sub Call_InsToDataView()
         drv("增減情形") = CombMONEYTYPE.Text
