@@ -213,9 +213,7 @@ Public Class frmMONEY
     End Sub
 
     Function CheckDate() As String
-        Dim tmp As String = ""
-
-        Return tmp
+        Return ""
     End Function
     ''' <summary>
     ''' Net change for the case: rows whose 增減情形 starts with "0" add, all others subtract. Example:
