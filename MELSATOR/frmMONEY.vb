@@ -312,11 +312,10 @@ Public Class frmMONEY
 
     Private Sub ButDelete_Click(sender As Object, e As EventArgs) Handles ButDelete.Click
         If WorkSENDED.Substring(0, 1).Equals("0") Then
-            Dim BoxStyle = MessageBoxButtons.YesNo
             Dim BoxMsg As MsgBoxResult
             BoxMsg = MessageBox.Show("請注意，資料刪除後將無法復原!" & ControlChars.NewLine & _
                                      "確定要刪除本筆資料嗎？", _
-                                      "刪除資料", BoxStyle, _
+                                      "刪除資料", MessageBoxButtons.YesNo, _
                                       MessageBoxIcon.Question)
             ' MessageBox.Show returns a DialogResult, but it is stored in a MsgBoxResult. The Yes
             ' and No cases still match because both enums give Yes and No the same values.
