@@ -185,7 +185,7 @@ Public Class frmDECLARE
             ElseIf Not IsMOBILE(EdtMOBILE.Text) Then
                 errormsg = "手機位格式不正確(例: 0935123456)"
                 EdtMOBILE.Focus()
-            ElseIf CType(EdtMOBILE.Text.Length, Integer) <> 10 Then
+            ElseIf EdtMOBILE.Text.Length <> 10 Then
                 errormsg = "手機  : 請輸入10碼手機電話"
                 EdtMOBILE.Focus()
             Else
