@@ -234,7 +234,7 @@ Public Class frmDECLARE
         Dim iYear As Date = DateTime.Now
         ' The date is built as a Taiwan (ROC) year, which is the Gregorian year minus 1911,
         ' followed by 0531; in 2024 this gives 113 & "0531" = "1130531".
-        EdtCLSDAT.Text = CType(iYear.Year.ToString, Integer) - 1911 & "0531"
+        EdtCLSDAT.Text = iYear.Year - 1911 & "0531"
 
 
         EdtCLSYY.Text = ""
