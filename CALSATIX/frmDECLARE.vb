@@ -185,7 +185,7 @@ Public Class frmDECLARE
             ElseIf Not IsMOBILE(EdtMOBILE.Text) Then
                 errormsg = "手機位格式不正確(例: 0935123456)"
                 EdtMOBILE.Focus()
-            ElseIf CType(EdtMOBILE.Text.Length, Integer) <> 10 Then
+            ElseIf EdtMOBILE.Text.Length <> 10 Then
                 errormsg = "手機  : 請輸入10碼手機電話"
                 EdtMOBILE.Focus()
             Else
@@ -234,7 +234,7 @@ Public Class frmDECLARE
         Dim iYear As Date = DateTime.Now
         ' The date is built as a Taiwan (ROC) year, which is the Gregorian year minus 1911,
         ' followed by 0531; in 2024 this gives 113 & "0531" = "1130531".
-        EdtCLSDAT.Text = CType(iYear.Year.ToString, Integer) - 1911 & "0531"
+        EdtCLSDAT.Text = iYear.Year - 1911 & "0531"
 
 
         EdtCLSYY.Text = ""

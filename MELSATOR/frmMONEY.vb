@@ -170,13 +170,13 @@ Public Class frmMONEY
         FirstSetDataBindings = True
     End Sub
     ''' <summary>
-    ''' iColumn is used as a row index into Table.Rows.
+    ''' iRow is an index into Table.Rows, not into the view.
     ''' </summary>
-    Sub Call_TxtToTableRows(iColumn As Integer)
-        MyDataView.Table.Rows(iColumn)("增減情形") = CombMONEYTYPE.Text
-        MyDataView.Table.Rows(iColumn)("增減金額") = EdtMONEY.Text
-        MyDataView.Table.Rows(iColumn)("案件編號") = EdtCASENO.Text
-        MyDataView.Table.Rows(iColumn)("序號") = EdtSEQ.Text
+    Sub Call_TxtToTableRows(iRow As Integer)
+        MyDataView.Table.Rows(iRow)("增減情形") = CombMONEYTYPE.Text
+        MyDataView.Table.Rows(iRow)("增減金額") = EdtMONEY.Text
+        MyDataView.Table.Rows(iRow)("案件編號") = EdtCASENO.Text
+        MyDataView.Table.Rows(iRow)("序號") = EdtSEQ.Text
     End Sub
     Sub Call_InsToDataView()
         drv("增減情形") = CombMONEYTYPE.Text
@@ -213,9 +213,7 @@ Public Class frmMONEY
     End Sub
 
     Function CheckDate() As String
-        Dim tmp As String = ""
-
-        Return tmp
+        Return ""
     End Function
     ''' <summary>
     ''' Net change for the case: rows whose 增減情形 starts with "0" add, all others subtract. Example:
@@ -314,11 +312,10 @@ Public Class frmMONEY
 
     Private Sub ButDelete_Click(sender As Object, e As EventArgs) Handles ButDelete.Click
         If WorkSENDED.Substring(0, 1).Equals("0") Then
-            Dim BoxStyle = MessageBoxButtons.YesNo
             Dim BoxMsg As MsgBoxResult
             BoxMsg = MessageBox.Show("請注意，資料刪除後將無法復原!" & ControlChars.NewLine & _
                                      "確定要刪除本筆資料嗎？", _
-                                      "刪除資料", BoxStyle, _
+                                      "刪除資料", MessageBoxButtons.YesNo, _
                                       MessageBoxIcon.Question)
             ' MessageBox.Show returns a DialogResult, but it is stored in a MsgBoxResult. The Yes
             ' and No cases still match because both enums give Yes and No the same values.
