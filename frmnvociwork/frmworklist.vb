@@ -187,19 +187,19 @@ Public Class frmworklist
     End Sub
 
     ''' <summary>
-    ''' iColumn is used as a row index into MyDataView.Table.Rows, not into the view.
+    ''' iRow is used as a row index into MyDataView.Table.Rows, not into the view.
     ''' </summary>
-    Sub Call_TxtToTableRows(ByVal iColumn As Integer)
-        MyDataView.Table.Rows(iColumn).Item("估驗日期") = EdtYYYMM.Text
-        MyDataView.Table.Rows(iColumn).Item("估驗金額") = EdtMONEY.Text
-        MyDataView.Table.Rows(iColumn).Item("統一發票號碼") = EdtTICKET.Text
+    Sub Call_TxtToTableRows(ByVal iRow As Integer)
+        MyDataView.Table.Rows(iRow).Item("估驗日期") = EdtYYYMM.Text
+        MyDataView.Table.Rows(iRow).Item("估驗金額") = EdtMONEY.Text
+        MyDataView.Table.Rows(iRow).Item("統一發票號碼") = EdtTICKET.Text
 
-        MyDataView.Table.Rows(iColumn).Item("案件編號") = EdtCASENO.Text
-        MyDataView.Table.Rows(iColumn).Item("估驗序號") = EdtSEQ.Text
-        MyDataView.Table.Rows(iColumn).Item("送件狀態") = EdtSENDED.Text
+        MyDataView.Table.Rows(iRow).Item("案件編號") = EdtCASENO.Text
+        MyDataView.Table.Rows(iRow).Item("估驗序號") = EdtSEQ.Text
+        MyDataView.Table.Rows(iRow).Item("送件狀態") = EdtSENDED.Text
 
-        MyDataView.Table.Rows(iColumn).Item("淨值申報年度") = edtCLSYY.Text
-        MyDataView.Table.Rows(iColumn).Item("發票上傳狀態") = edtCHECKUPFILE.Text
+        MyDataView.Table.Rows(iRow).Item("淨值申報年度") = edtCLSYY.Text
+        MyDataView.Table.Rows(iRow).Item("發票上傳狀態") = edtCHECKUPFILE.Text
     End Sub
     ''' <summary>
     ''' drv must be the row added by Call_ClearInsToDataView. A blank amount is stored as "0".
