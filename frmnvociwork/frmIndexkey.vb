@@ -182,21 +182,21 @@ Public Class frmIndexkey
     ''' <summary>
     ''' Kind and county are stored as SelectedIndex, which equals their value by the list invariant.
     ''' </summary>
-    Public Sub Call_TxtToTableRows(ByVal iColumn As Integer)
+    Public Sub Call_TxtToTableRows(ByVal iRow As Integer)
 
-        MyDataView.Table.Rows(iColumn).Item("執照年度") = EdtYYY.Text
-        MyDataView.Table.Rows(iColumn).Item("執照類別") = edtKIND.SelectedIndex
-        MyDataView.Table.Rows(iColumn).Item("執照號碼") = EdtNO1.Text
-        MyDataView.Table.Rows(iColumn).Item("開工日期") = edtcommence_date.Text
-        MyDataView.Table.Rows(iColumn).Item("預定竣工日期") = edtpre_complete_date.Text
-        MyDataView.Table.Rows(iColumn).Item("實際竣工日期") = edtCOMPLETE_DATE.Text
-        MyDataView.Table.Rows(iColumn).Item("序號") = EdtSEQ.Text
-        MyDataView.Table.Rows(iColumn).Item("案件編號") = EdtCASENO.Text
-        MyDataView.Table.Rows(iColumn).Item("執照號碼中文") = edtLICENSE_DESC.Text
-        MyDataView.Table.Rows(iColumn).Item("INDEX_KEY") = edtINDEX_KEY.Text
-        MyDataView.Table.Rows(iColumn).Item("使用執照中文") = edtUSE_LICENSE_DESC.Text
-        MyDataView.Table.Rows(iColumn).Item("使用執照") = edtUSE_INDEX_KEY.Text
-        MyDataView.Table.Rows(iColumn).Item("縣市別") = cmbPAS.SelectedIndex   '縣市別
+        MyDataView.Table.Rows(iRow).Item("執照年度") = EdtYYY.Text
+        MyDataView.Table.Rows(iRow).Item("執照類別") = edtKIND.SelectedIndex
+        MyDataView.Table.Rows(iRow).Item("執照號碼") = EdtNO1.Text
+        MyDataView.Table.Rows(iRow).Item("開工日期") = edtcommence_date.Text
+        MyDataView.Table.Rows(iRow).Item("預定竣工日期") = edtpre_complete_date.Text
+        MyDataView.Table.Rows(iRow).Item("實際竣工日期") = edtCOMPLETE_DATE.Text
+        MyDataView.Table.Rows(iRow).Item("序號") = EdtSEQ.Text
+        MyDataView.Table.Rows(iRow).Item("案件編號") = EdtCASENO.Text
+        MyDataView.Table.Rows(iRow).Item("執照號碼中文") = edtLICENSE_DESC.Text
+        MyDataView.Table.Rows(iRow).Item("INDEX_KEY") = edtINDEX_KEY.Text
+        MyDataView.Table.Rows(iRow).Item("使用執照中文") = edtUSE_LICENSE_DESC.Text
+        MyDataView.Table.Rows(iRow).Item("使用執照") = edtUSE_INDEX_KEY.Text
+        MyDataView.Table.Rows(iRow).Item("縣市別") = cmbPAS.SelectedIndex   '縣市別
     End Sub
     ''' <summary>
     ''' Fills the row added by Call_ClearInsToDataView. drv must still point at it.
