@@ -562,7 +562,7 @@ Public Class frmIndexkey
                     b.WriteValue()
                 Next
                 MyDataView.Table.AcceptChanges() '移入OK後,先接受,再資料遞回
-                Dim iCols As Integer = 0
+                Dim iRow As Integer = 0
                 Dim oRow As DataRow
                 For Each oRow In MyDataView.Table.Rows
                     If Not oRow.RowState = DataRowState.Deleted Then
@@ -570,10 +570,10 @@ Public Class frmIndexkey
                             Exit For
                         End If
                     End If
-                    iCols += 1
+                    iRow += 1
                 Next
-                ' iCols is a table row index, not a view index.
-                Call Call_TxtToTableRows(iCols)
+                ' iRow is a table row index, not a view index.
+                Call Call_TxtToTableRows(iRow)
             End If
             '檢查日期,要使用MyDataView再去檢查
             sCheckMsg = CheckDate()
