@@ -566,7 +566,7 @@ Public Class frmIndexkey
                 Dim oRow As DataRow
                 For Each oRow In MyDataView.Table.Rows
                     If Not oRow.RowState = DataRowState.Deleted Then
-                        If (CStr(oRow.Item("案件編號").ToString) = EdtCASENO.Text) And (CStr(oRow.Item("序號").ToString) = EdtSEQ.Text) Then
+                        If (oRow.Item("案件編號").ToString = EdtCASENO.Text) And (oRow.Item("序號").ToString = EdtSEQ.Text) Then
                             Exit For
                         End If
                     End If
