@@ -622,7 +622,6 @@ Public Class frmIndexkey
     Public Sub CheckWork_SENDED()
         Try
             Dim SDATA As String = ""   '接收回傳資料
-            Dim TransSDATA As String = ""
             Dim work_kind As String = ""
             ' Kind index 0, 1 and 2 are sent to the lookup as work kind "1", "2" and "4". Any
             ' other index leaves work_kind empty, and the check below then asks for the permit
@@ -658,10 +657,7 @@ Public Class frmIndexkey
                     SDATA = cWorkLib.SetJsonDataParam5Result("getOracleBM_BASE", EdtYYY.Text, work_kind, EdtNO1.Text, _
                                                             getCmbPASNO(CInt(cmbPAS.SelectedValue)), getCmbPAS(cmbPAS.SelectedValue), sstatus, smsg)
                     If Not SDATA.Equals("") Then
-                        ' CStr of the DialogResult gives its number as a string, and the
-                        ' comparison below treats it as a number. 6 is DialogResult.Yes.
-                        TransSDATA = CStr(MessageBox.Show("是否是否取代原先所登打的資料?", "建築執照號碼", MessageBoxButtons.YesNo))
-                        If TransSDATA = 6 Then
+                        If MessageBox.Show("是否是否取代原先所登打的資料?", "建築執照號碼", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes Then
                             ' Only county value "7" returns comma-separated fields: [0]
                             ' commencement, [1] planned completion, [2] actual completion, [3]
                             ' permit description. For every other county the whole response goes
