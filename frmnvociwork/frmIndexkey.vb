@@ -759,7 +759,6 @@ Public Class frmIndexkey
         Try
             If cmbPAS.SelectedValue.Equals("7") Then
                 Dim SDATA As String = ""   '接收回傳資料
-                Dim smsg2 As String = ""
                 Dim work_kind As String = ""
                 If edtKIND.SelectedIndex.Equals(0) Then
                     work_kind = "1"
