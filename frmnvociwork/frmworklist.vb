@@ -558,7 +558,7 @@ Public Class frmworklist
                 MyDataView.Table.AcceptChanges()
                 Dim kx As Integer = 0
                 For Each cRow As DataRow In MyDataView.Table.Rows
-                    If CType(cRow, DataRow).RowState = DataRowState.Deleted Then
+                    If cRow.RowState = DataRowState.Deleted Then
                         kx = kx + 1
                         Continue For
                     End If
