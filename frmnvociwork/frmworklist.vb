@@ -416,8 +416,7 @@ Public Class frmworklist
             EdtYYYMM.Focus()
             Label17.Text = ""
         Else
-            Dim str As String = "此案件狀態為:" + WorkSENDED + ",無法修改資料!!"
-            MessageBox.Show(str, APP_NAME, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show("此案件狀態為:" + WorkSENDED + ",無法修改資料!!", APP_NAME, MessageBoxButtons.OK, MessageBoxIcon.Information)
             Exit Sub
         End If
 
