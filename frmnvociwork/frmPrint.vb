@@ -447,11 +447,9 @@ Public Class frmPrint
             '上傳檔案
             If OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
-                Dim tmpty As String = WorkCLSUNI
-
                 ' The file is uploaded under the company key; an empty return string means
                 ' success, anything else is the message to show.
-                Dim rtnmsg As String = cWorkLib.setUploadFile_nodejs(OpenFileDialog1.FileName, tmpty, "前總額結算", "PRINT")
+                Dim rtnmsg As String = cWorkLib.setUploadFile_nodejs(OpenFileDialog1.FileName, WorkCLSUNI, "前總額結算", "PRINT")
                 If rtnmsg.Equals("") Then
                     MessageBox.Show("承攬總額結算表檔案上傳成功!!", APP_NAME, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Else
