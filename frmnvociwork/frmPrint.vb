@@ -246,7 +246,7 @@ Public Class frmPrint
         If Not (SENDED.Length = 0) Then
             ' Only cases whose status starts with "0" or "1" may print this report; the length
             ' check above makes Substring(0, 1) in range.
-            If SENDED.ToString().Substring(0, 1).Equals("0") Or SENDED.ToString().Substring(0, 1).Equals("1") Then
+            If SENDED.Substring(0, 1).Equals("0") Or SENDED.Substring(0, 1).Equals("1") Then
                 '工程案件未申報 變更工程追加減帳務明細表 
 
                 Button3.Cursor = Cursors.WaitCursor
