@@ -388,8 +388,6 @@ Public Class frmPrint
             '計算目前所在記錄列發生錯誤不處理 
         End Try
 
-        Dim CLSNAME As String = ""
-
         ' This report needs no service call; it is built only from the grid row and sDataFileName.
         PrintTableCLSWORK_ANNEX = cPrintQueryCLSWORK_ANNEX.PrintCLSWORK_ANNEX(PrintDataGridView, sDataFileName, curRowIndex)
 
