@@ -182,21 +182,21 @@ Public Class frmIndexkey
     ''' <summary>
     ''' Kind and county are stored as SelectedIndex, which equals their value by the list invariant.
     ''' </summary>
-    Public Sub Call_TxtToTableRows(ByVal iColumn As Integer)
+    Public Sub Call_TxtToTableRows(ByVal iRow As Integer)
 
-        MyDataView.Table.Rows(iColumn).Item("執照年度") = EdtYYY.Text
-        MyDataView.Table.Rows(iColumn).Item("執照類別") = edtKIND.SelectedIndex
-        MyDataView.Table.Rows(iColumn).Item("執照號碼") = EdtNO1.Text
-        MyDataView.Table.Rows(iColumn).Item("開工日期") = edtcommence_date.Text
-        MyDataView.Table.Rows(iColumn).Item("預定竣工日期") = edtpre_complete_date.Text
-        MyDataView.Table.Rows(iColumn).Item("實際竣工日期") = edtCOMPLETE_DATE.Text
-        MyDataView.Table.Rows(iColumn).Item("序號") = EdtSEQ.Text
-        MyDataView.Table.Rows(iColumn).Item("案件編號") = EdtCASENO.Text
-        MyDataView.Table.Rows(iColumn).Item("執照號碼中文") = edtLICENSE_DESC.Text
-        MyDataView.Table.Rows(iColumn).Item("INDEX_KEY") = edtINDEX_KEY.Text
-        MyDataView.Table.Rows(iColumn).Item("使用執照中文") = edtUSE_LICENSE_DESC.Text
-        MyDataView.Table.Rows(iColumn).Item("使用執照") = edtUSE_INDEX_KEY.Text
-        MyDataView.Table.Rows(iColumn).Item("縣市別") = cmbPAS.SelectedIndex   '縣市別
+        MyDataView.Table.Rows(iRow).Item("執照年度") = EdtYYY.Text
+        MyDataView.Table.Rows(iRow).Item("執照類別") = edtKIND.SelectedIndex
+        MyDataView.Table.Rows(iRow).Item("執照號碼") = EdtNO1.Text
+        MyDataView.Table.Rows(iRow).Item("開工日期") = edtcommence_date.Text
+        MyDataView.Table.Rows(iRow).Item("預定竣工日期") = edtpre_complete_date.Text
+        MyDataView.Table.Rows(iRow).Item("實際竣工日期") = edtCOMPLETE_DATE.Text
+        MyDataView.Table.Rows(iRow).Item("序號") = EdtSEQ.Text
+        MyDataView.Table.Rows(iRow).Item("案件編號") = EdtCASENO.Text
+        MyDataView.Table.Rows(iRow).Item("執照號碼中文") = edtLICENSE_DESC.Text
+        MyDataView.Table.Rows(iRow).Item("INDEX_KEY") = edtINDEX_KEY.Text
+        MyDataView.Table.Rows(iRow).Item("使用執照中文") = edtUSE_LICENSE_DESC.Text
+        MyDataView.Table.Rows(iRow).Item("使用執照") = edtUSE_INDEX_KEY.Text
+        MyDataView.Table.Rows(iRow).Item("縣市別") = cmbPAS.SelectedIndex   '縣市別
     End Sub
     ''' <summary>
     ''' Fills the row added by Call_ClearInsToDataView. drv must still point at it.
@@ -562,18 +562,18 @@ Public Class frmIndexkey
                     b.WriteValue()
                 Next
                 MyDataView.Table.AcceptChanges() '移入OK後,先接受,再資料遞回
-                Dim iCols As Integer = 0
+                Dim iRow As Integer = 0
                 Dim oRow As DataRow
                 For Each oRow In MyDataView.Table.Rows
                     If Not oRow.RowState = DataRowState.Deleted Then
-                        If (CStr(oRow.Item("案件編號").ToString) = EdtCASENO.Text) And (CStr(oRow.Item("序號").ToString) = EdtSEQ.Text) Then
+                        If (oRow.Item("案件編號").ToString = EdtCASENO.Text) And (oRow.Item("序號").ToString = EdtSEQ.Text) Then
                             Exit For
                         End If
                     End If
-                    iCols += 1
+                    iRow += 1
                 Next
-                ' iCols is a table row index, not a view index.
-                Call Call_TxtToTableRows(iCols)
+                ' iRow is a table row index, not a view index.
+                Call Call_TxtToTableRows(iRow)
             End If
             '檢查日期,要使用MyDataView再去檢查
             sCheckMsg = CheckDate()
@@ -622,7 +622,6 @@ Public Class frmIndexkey
     Public Sub CheckWork_SENDED()
         Try
             Dim SDATA As String = ""   '接收回傳資料
-            Dim TransSDATA As String = ""
             Dim work_kind As String = ""
             ' Kind index 0, 1 and 2 are sent to the lookup as work kind "1", "2" and "4". Any
             ' other index leaves work_kind empty, and the check below then asks for the permit
@@ -658,10 +657,7 @@ Public Class frmIndexkey
                     SDATA = cWorkLib.SetJsonDataParam5Result("getOracleBM_BASE", EdtYYY.Text, work_kind, EdtNO1.Text, _
                                                             getCmbPASNO(CInt(cmbPAS.SelectedValue)), getCmbPAS(cmbPAS.SelectedValue), sstatus, smsg)
                     If Not SDATA.Equals("") Then
-                        ' CStr of the DialogResult gives its number as a string, and the
-                        ' comparison below treats it as a number. 6 is DialogResult.Yes.
-                        TransSDATA = CStr(MessageBox.Show("是否是否取代原先所登打的資料?", "建築執照號碼", MessageBoxButtons.YesNo))
-                        If TransSDATA = 6 Then
+                        If MessageBox.Show("是否是否取代原先所登打的資料?", "建築執照號碼", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes Then
                             ' Only county value "7" returns comma-separated fields: [0]
                             ' commencement, [1] planned completion, [2] actual completion, [3]
                             ' permit description. For every other county the whole response goes
@@ -763,7 +759,6 @@ Public Class frmIndexkey
         Try
             If cmbPAS.SelectedValue.Equals("7") Then
                 Dim SDATA As String = ""   '接收回傳資料
-                Dim smsg2 As String = ""
                 Dim work_kind As String = ""
                 If edtKIND.SelectedIndex.Equals(0) Then
                     work_kind = "1"

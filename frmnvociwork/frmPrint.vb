@@ -246,7 +246,7 @@ Public Class frmPrint
         If Not (SENDED.Length = 0) Then
             ' Only cases whose status starts with "0" or "1" may print this report; the length
             ' check above makes Substring(0, 1) in range.
-            If SENDED.ToString().Substring(0, 1).Equals("0") Or SENDED.ToString().Substring(0, 1).Equals("1") Then
+            If SENDED.Substring(0, 1).Equals("0") Or SENDED.Substring(0, 1).Equals("1") Then
                 '工程案件未申報 變更工程追加減帳務明細表 
 
                 Button3.Cursor = Cursors.WaitCursor
@@ -388,8 +388,6 @@ Public Class frmPrint
             '計算目前所在記錄列發生錯誤不處理 
         End Try
 
-        Dim CLSNAME As String = ""
-
         ' This report needs no service call; it is built only from the grid row and sDataFileName.
         PrintTableCLSWORK_ANNEX = cPrintQueryCLSWORK_ANNEX.PrintCLSWORK_ANNEX(PrintDataGridView, sDataFileName, curRowIndex)
 
@@ -447,11 +445,9 @@ Public Class frmPrint
             '上傳檔案
             If OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
-                Dim tmpty As String = WorkCLSUNI
-
                 ' The file is uploaded under the company key; an empty return string means
                 ' success, anything else is the message to show.
-                Dim rtnmsg As String = cWorkLib.setUploadFile_nodejs(OpenFileDialog1.FileName, tmpty, "前總額結算", "PRINT")
+                Dim rtnmsg As String = cWorkLib.setUploadFile_nodejs(OpenFileDialog1.FileName, WorkCLSUNI, "前總額結算", "PRINT")
                 If rtnmsg.Equals("") Then
                     MessageBox.Show("承攬總額結算表檔案上傳成功!!", APP_NAME, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Else
