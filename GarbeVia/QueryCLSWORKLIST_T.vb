@@ -32,7 +32,7 @@ Public Class QueryCLSWORKLIST_T
         Dim objSTM As StreamReader = New StreamReader(objFile, Encoding.Default)
 
         While objSTM.Peek() > -1
-            strText += CType(objSTM.ReadLine, String)
+            strText += objSTM.ReadLine
         End While
         objSTM.Close()
 

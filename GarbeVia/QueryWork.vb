@@ -34,7 +34,7 @@ Public Class QueryWork
         Dim objSTM As StreamReader = New StreamReader(objFile, Encoding.Default)
 
         While objSTM.Peek() > -1
-            strText += CType(objSTM.ReadLine, String)
+            strText += objSTM.ReadLine
         End While
         objSTM.Close()
 
