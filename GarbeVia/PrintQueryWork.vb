@@ -512,7 +512,7 @@ Public Class PrintQueryWork
             For i As Integer = 0 To sCLSWORKCLSNatureList.Count - 1
                 Dim sCLSWORKCLSNatureName As String = ""
                 If sCLSWORKCLSNatureList(i).Equals("1") = True Then
-                    sCLSWORKCLSNatureName = getName(CInt(i))
+                    sCLSWORKCLSNatureName = getName(i)
                     If sCLSWORKCLSNatureResult = "" Then
                         sCLSWORKCLSNatureResult = sCLSWORKCLSNatureName
                     Else
