@@ -368,7 +368,7 @@ Public Class QueryDECLARE
             Dim P_DATE As String
             ' The Gregorian year minus 1911 gives the ROC year, so 2024 yields "1130531" as the
             ' cutoff.
-            P_DATE = CInt(DateTime.Now.Year.ToString()) - 1911 & "0531"
+            P_DATE = DateTime.Now.Year - 1911 & "0531"
             ' Every branch assigns lock, so no row inherits the previous row's value. A missing,
             ' null or empty SIGN_DATE leaves the box unticked.
             If p_SIGN_DATE <> "" Then
