@@ -44,7 +44,6 @@ Public Class PrintQueryWorkDetails
             Dim json1 As JArray = JsonConvert.DeserializeObject(predata1)
 
             Dim MyTable As DataTable = New DataTable
-            Dim sSEQNOCheck As String = ""
 
             Call SetDataGridPrivate_CLSWork_T_Details(MyTable)
             Call SetJOSNDataGrid_CLSWork_T_Details(json, MyTable, iRowCount, json1, s_MON_HIST_ALL_Count, s_ClsWorkList_T_MONEY, s_SENDED, s_MON_HIST_ALL_sum)
