@@ -136,7 +136,7 @@ Public Class QueryCLSWORKLIST_T
         '解析 JSON 字串後帶入 DataGrid中
         Dim i As Integer
         Dim S1 As String, S2 As String, S3 As String, S4 As String, S5 As String, S6 As String, S7 As String
-        Dim strSHARE_DESC As String = ""
+        Dim strCHECKUPFILE As String = ""
 
         For i = 0 To JS.Count - 1 Step 1
             If Not JS(i).Item("CASENO") Is Nothing Then
@@ -188,14 +188,14 @@ Public Class QueryCLSWORKLIST_T
                 S7 = ""
             End If
             If Not JS(i).Item("CHECKUPFILE") Is Nothing Then
-                strSHARE_DESC = JS(i).Item("CHECKUPFILE").ToString
+                strCHECKUPFILE = JS(i).Item("CHECKUPFILE").ToString
             Else
-                strSHARE_DESC = ""
+                strCHECKUPFILE = ""
             End If
             ' Values go in by position, not by name. SEQ, YYYMM, MONEY, TICKET, CASENO, SENDED,
             ' CLSYY and CHECKUPFILE fill columns 0 to 7 in that order, so this list must follow
             ' the column order in SetDataGridPrivate_CLSWORKLIST_T.
-            MyTable.Rows.Add(S2, S3, S4, S5, S1, S6, S7, strSHARE_DESC)
+            MyTable.Rows.Add(S2, S3, S4, S5, S1, S6, S7, strCHECKUPFILE)
         Next
     End Sub
 
