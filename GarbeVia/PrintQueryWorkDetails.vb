@@ -177,7 +177,7 @@ Public Class PrintQueryWorkDetails
 
             Dim MyTable As DataTable = New DataTable
 
-            Call SetDataGridPrivate_CLSWORKINDEXKEY_Q_MyTableMONEY(MyTable)
+            Call SetDataGridPrivate_CLSWORKINDEXKEY_Q(MyTable)
             Call SetJOSNDataGrid_CLSWORKINDEXKEY_Q(json, MyTable)
             MyTable.TableName = "CLSWORKINDEXKEY_Q"
 
@@ -193,7 +193,7 @@ Public Class PrintQueryWorkDetails
     ''' <summary>
     ''' The 10-character date limit fits the formatted form, for example "112年03月15日".
     ''' </summary>
-    Public Sub SetDataGridPrivate_CLSWORKINDEXKEY_Q_MyTableMONEY(ByRef MyTable As DataTable)
+    Public Sub SetDataGridPrivate_CLSWORKINDEXKEY_Q(ByRef MyTable As DataTable)
 
         Dim MyDataColumn As DataColumn
         MyDataColumn = New DataColumn()
