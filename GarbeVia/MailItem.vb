@@ -1,5 +1,5 @@
 ''' <summary>
-''' Both values are set only by the constructor, and no shown member reads them back.
+''' Both values are set only by the constructor, and no member reads them back.
 ''' </summary>
 Public Class MailItem
     '宣告郵遞區號的變數
