@@ -44,7 +44,6 @@ Public Class PrintQueryWorkDetails
             Dim json1 As JArray = JsonConvert.DeserializeObject(predata1)
 
             Dim MyTable As DataTable = New DataTable
-            Dim sSEQNOCheck As String = ""
 
             Call SetDataGridPrivate_CLSWork_T_Details(MyTable)
             Call SetJOSNDataGrid_CLSWork_T_Details(json, MyTable, iRowCount, json1, s_MON_HIST_ALL_Count, s_ClsWorkList_T_MONEY, s_SENDED, s_MON_HIST_ALL_sum)
@@ -178,7 +177,7 @@ Public Class PrintQueryWorkDetails
 
             Dim MyTable As DataTable = New DataTable
 
-            Call SetDataGridPrivate_CLSWORKINDEXKEY_Q_MyTableMONEY(MyTable)
+            Call SetDataGridPrivate_CLSWORKINDEXKEY_Q(MyTable)
             Call SetJOSNDataGrid_CLSWORKINDEXKEY_Q(json, MyTable)
             MyTable.TableName = "CLSWORKINDEXKEY_Q"
 
@@ -194,7 +193,7 @@ Public Class PrintQueryWorkDetails
     ''' <summary>
     ''' The 10-character date limit fits the formatted form, for example "112年03月15日".
     ''' </summary>
-    Public Sub SetDataGridPrivate_CLSWORKINDEXKEY_Q_MyTableMONEY(ByRef MyTable As DataTable)
+    Public Sub SetDataGridPrivate_CLSWORKINDEXKEY_Q(ByRef MyTable As DataTable)
 
         Dim MyDataColumn As DataColumn
         MyDataColumn = New DataColumn()
