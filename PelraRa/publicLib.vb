@@ -191,7 +191,7 @@ Public Class publicLib
     End Function
     Public Function GetToDate() As String
         Dim clock As Date = Date.Now
-        Return CInt(clock.Year.ToString) - 1911 & clock.Month.ToString.PadLeft(2, "0") & clock.Day.ToString().PadLeft(2, "0")
+        Return clock.Year - 1911 & clock.Month.ToString.PadLeft(2, "0") & clock.Day.ToString().PadLeft(2, "0")
     End Function
 
     Public Sub CallZipText(ByVal sFileName As String)
