@@ -78,10 +78,8 @@ Public Class publicLib
         Return False
     End Function
     Public Function GetDataFileName(ByVal sCLSUNI As String)
-        Dim sNewStudNo As String = ""
         Dim iNewValue As String = System.Guid.NewGuid.ToString()
-        sNewStudNo = sCLSUNI & iNewValue.Replace("-", "")
-        Return sNewStudNo
+        Return sCLSUNI & iNewValue.Replace("-", "")
     End Function
 
     Public Function GetRegistryWebServers()
