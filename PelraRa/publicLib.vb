@@ -211,9 +211,7 @@ Public Class publicLib
         oWebClient.Dispose()
 
         If System.IO.File.Exists(QueryDownload) = True Then
-            Dim sZipFile As String = QueryDownload
-
-            Using zipFileToExtract As New ZipFile(sZipFile, System.Text.Encoding.Default)
+            Using zipFileToExtract As New ZipFile(QueryDownload, System.Text.Encoding.Default)
                 Dim insDir As String
                 tmpDir1 = SystemPath & "\TempQueryDownload\"
                 insDir = ""
@@ -230,11 +228,9 @@ Public Class publicLib
                 Next
             End Using
             '刪除壓縮檔
-            Dim DeleFileStr As String = ""
-            DeleFileStr = QueryDownload
             If System.IO.Directory.Exists(SystemPath & "\QueryDownload\") Then
-                If System.IO.File.Exists(DeleFileStr) Then
-                    My.Computer.FileSystem.DeleteFile(DeleFileStr)
+                If System.IO.File.Exists(QueryDownload) Then
+                    My.Computer.FileSystem.DeleteFile(QueryDownload)
                 End If
             End If
         End If
@@ -1260,9 +1256,8 @@ Public Class publicLib
                 zip1 = Nothing
                 nvm = Nothing
                 '上傳完 刪除temp中檔案
-                Dim DeleFileStr1 As String = SFILEPATHs
-                If System.IO.File.Exists(DeleFileStr1) Then
-                    My.Computer.FileSystem.DeleteFile(DeleFileStr1)
+                If System.IO.File.Exists(SFILEPATHs) Then
+                    My.Computer.FileSystem.DeleteFile(SFILEPATHs)
                 End If
             End Try
         Catch ex As Exception
