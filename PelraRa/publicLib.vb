@@ -212,9 +212,7 @@ Public Class publicLib
 
         If System.IO.File.Exists(QueryDownload) = True Then
             Using zipFileToExtract As New ZipFile(QueryDownload, System.Text.Encoding.Default)
-                Dim insDir As String
                 tmpDir1 = SystemPath & "\TempQueryDownload\"
-                insDir = ""
                 If System.IO.Directory.Exists(tmpDir1) = False Then
                     My.Computer.FileSystem.CreateDirectory(tmpDir1)
                 End If
@@ -630,7 +628,6 @@ Public Class publicLib
                 End If
                 Dim sRet As String = ""
                 '壓縮透過zip
-                Dim Txt_Path As String = ""
 
                 '存檔
                 Dim FilePath As String = SystemPath & "\temp\" & sFileName
@@ -727,7 +724,6 @@ Public Class publicLib
                 End If
                 Dim sRet As String = ""
                 '壓縮透過zip
-                Dim Txt_Path As String = ""
 
                 '存檔
                 Dim FilePath As String = SystemPath & "\temp\" & sFileName
@@ -806,7 +802,6 @@ Public Class publicLib
                 End If
                 Dim sRet As String = ""
                 '壓縮透過zip
-                Dim Txt_Path As String = ""
 
                 '存檔
                 Dim FilePath As String = SystemPath & "\temp\" & sFileName
@@ -883,7 +878,6 @@ Public Class publicLib
                 End If
                 Dim sRet As String = ""
                 '壓縮透過zip
-                Dim Txt_Path As String = ""
 
                 '存檔
                 Dim FilePath As String = SystemPath & "\temp\" & sFileName
@@ -917,7 +911,6 @@ Public Class publicLib
     Public Function SetCLSVALUE_T_Json_Web(ByRef sDataView As DataView, ByRef PointList As List(Of Object), ByVal iCurrentRow As Integer) As Boolean
         Dim RetB As Boolean = True
         Try
-            Dim iITEM As Integer = 1
             For Each oRow As DataRow In sDataView.Table.Rows
                 '若有勾選
                 Dim clsWORKOBJ As New CLSVALUE_T
@@ -930,7 +923,6 @@ Public Class publicLib
 
                     PointList.Add(clsWORKOBJ)
                 End If
-                iITEM += 1
             Next
             Return RetB
         Catch ex As Exception
@@ -987,7 +979,6 @@ Public Class publicLib
                 End If
                 Dim sRet As String = ""
                 '壓縮透過zip
-                Dim Txt_Path As String = ""
 
                 '存檔
                 Dim FilePath As String = SystemPath & "\temp\" & sFileName
