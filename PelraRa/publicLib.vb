@@ -33,24 +33,24 @@ Public Class publicLib
     End Sub
     Public Function GetRegistry_ProxyPort()
         If WOW64() Then
-            Dim sServerPath As String = ""
-            sServerPath = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Wow6432Node\Nvoci", "ProxyPort", "無ProxyPort")
-            Return sServerPath
+            Dim sProxyPort As String = ""
+            sProxyPort = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Wow6432Node\Nvoci", "ProxyPort", "無ProxyPort")
+            Return sProxyPort
         Else
-            Dim sServerPath As String = ""
-            sServerPath = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Nvoci", "ProxyPort", "無ProxyPort")
-            Return sServerPath
+            Dim sProxyPort As String = ""
+            sProxyPort = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Nvoci", "ProxyPort", "無ProxyPort")
+            Return sProxyPort
         End If
     End Function
     Public Function GetRegistry_ProxyIP()
         If WOW64() Then
-            Dim sServerPath As String = ""
-            sServerPath = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Wow6432Node\Nvoci", "ProxyIP", "無ProxyIP")
-            Return sServerPath
+            Dim sProxyIP As String = ""
+            sProxyIP = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Wow6432Node\Nvoci", "ProxyIP", "無ProxyIP")
+            Return sProxyIP
         Else
-            Dim sServerPath As String = ""
-            sServerPath = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Nvoci", "ProxyIP", "無ProxyIP")
-            Return sServerPath
+            Dim sProxyIP As String = ""
+            sProxyIP = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Nvoci", "ProxyIP", "無ProxyIP")
+            Return sProxyIP
         End If
     End Function
     Public Function CheckInputCharType(ByVal stud_no As String) As Boolean
