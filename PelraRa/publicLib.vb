@@ -197,7 +197,7 @@ Public Class publicLib
         CallWebServices_Proxy()
 
         Dim objZip As New CylaZa.LorradorWebService.LorradorWebServiceService
-        objZip.Timeout = -1
+        objZip.Timeout = System.Threading.Timeout.Infinite
         objZip.Url = GetRegistryWebServers()
 
         Dim tmpDir As String = SystemPath & "\QueryDownload"
@@ -344,7 +344,7 @@ Public Class publicLib
         Dim neworderitemJson As String = JsonConvert.SerializeObject(DtaList)
 
         Dim objService As New CylaZa.LorradorWebService.LorradorWebServiceService()
-        objService.Timeout = -1
+        objService.Timeout = System.Threading.Timeout.Infinite
         objService.Url = GetRegistryWebServers()
 
         Dim ustr As String = ""
@@ -399,7 +399,7 @@ Public Class publicLib
         Dim allJson As String = JsonConvert.SerializeObject(DtaList)
 
         Dim objService As New CylaZa.LorradorWebService.LorradorWebServiceService()
-        objService.Timeout = -1
+        objService.Timeout = System.Threading.Timeout.Infinite
         objService.Url = GetRegistryWebServers()
 
         Dim ustr As String = ""
@@ -464,7 +464,7 @@ Public Class publicLib
 
         Dim objService As New CylaZa.LorradorWebService.LorradorWebServiceService()
 
-        objService.Timeout = -1
+        objService.Timeout = System.Threading.Timeout.Infinite
         objService.Url = GetRegistryWebServers()
 
         Dim ustr As String = ""
@@ -539,7 +539,7 @@ Public Class publicLib
 
             Dim objService As New CylaZa.LorradorWebService.LorradorWebServiceService()
 
-            objService.Timeout = -1
+            objService.Timeout = System.Threading.Timeout.Infinite
             objService.Url = GetRegistryWebServers()
 
             Dim ustr As String = ""
@@ -1069,7 +1069,7 @@ Public Class publicLib
             Dim allJson As String = JsonConvert.SerializeObject(DtaList)
 
             Dim objService As New CylaZa.LorradorWebService.LorradorWebServiceService()
-            objService.Timeout = -1
+            objService.Timeout = System.Threading.Timeout.Infinite
             objService.Url = GetRegistryWebServers()
 
             Dim ustr As String = ""
