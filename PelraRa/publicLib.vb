@@ -33,24 +33,24 @@ Public Class publicLib
     End Sub
     Public Function GetRegistry_ProxyPort()
         If WOW64() Then
-            Dim sServerPath As String = ""
-            sServerPath = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Wow6432Node\Nvoci", "ProxyPort", "無ProxyPort")
-            Return sServerPath
+            Dim sProxyPort As String = ""
+            sProxyPort = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Wow6432Node\Nvoci", "ProxyPort", "無ProxyPort")
+            Return sProxyPort
         Else
-            Dim sServerPath As String = ""
-            sServerPath = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Nvoci", "ProxyPort", "無ProxyPort")
-            Return sServerPath
+            Dim sProxyPort As String = ""
+            sProxyPort = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Nvoci", "ProxyPort", "無ProxyPort")
+            Return sProxyPort
         End If
     End Function
     Public Function GetRegistry_ProxyIP()
         If WOW64() Then
-            Dim sServerPath As String = ""
-            sServerPath = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Wow6432Node\Nvoci", "ProxyIP", "無ProxyIP")
-            Return sServerPath
+            Dim sProxyIP As String = ""
+            sProxyIP = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Wow6432Node\Nvoci", "ProxyIP", "無ProxyIP")
+            Return sProxyIP
         Else
-            Dim sServerPath As String = ""
-            sServerPath = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Nvoci", "ProxyIP", "無ProxyIP")
-            Return sServerPath
+            Dim sProxyIP As String = ""
+            sProxyIP = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Nvoci", "ProxyIP", "無ProxyIP")
+            Return sProxyIP
         End If
     End Function
     Public Function CheckInputCharType(ByVal stud_no As String) As Boolean
@@ -78,10 +78,8 @@ Public Class publicLib
         Return False
     End Function
     Public Function GetDataFileName(ByVal sCLSUNI As String)
-        Dim sNewStudNo As String = ""
         Dim iNewValue As String = System.Guid.NewGuid.ToString()
-        sNewStudNo = sCLSUNI & iNewValue.Replace("-", "")
-        Return sNewStudNo
+        Return sCLSUNI & iNewValue.Replace("-", "")
     End Function
 
     Public Function GetRegistryWebServers()
@@ -191,7 +189,7 @@ Public Class publicLib
     End Function
     Public Function GetToDate() As String
         Dim clock As Date = Date.Now
-        Return CInt(clock.Year.ToString) - 1911 & clock.Month.ToString.PadLeft(2, "0") & clock.Day.ToString().PadLeft(2, "0")
+        Return clock.Year - 1911 & clock.Month.ToString.PadLeft(2, "0") & clock.Day.ToString().PadLeft(2, "0")
     End Function
 
     Public Sub CallZipText(ByVal sFileName As String)
@@ -199,7 +197,7 @@ Public Class publicLib
         CallWebServices_Proxy()
 
         Dim objZip As New CylaZa.LorradorWebService.LorradorWebServiceService
-        objZip.Timeout = -1
+        objZip.Timeout = System.Threading.Timeout.Infinite
         objZip.Url = GetRegistryWebServers()
 
         Dim tmpDir As String = SystemPath & "\QueryDownload"
@@ -213,12 +211,8 @@ Public Class publicLib
         oWebClient.Dispose()
 
         If System.IO.File.Exists(QueryDownload) = True Then
-            Dim sZipFile As String = QueryDownload
-
-            Using zipFileToExtract As New ZipFile(sZipFile, System.Text.Encoding.Default)
-                Dim insDir As String
+            Using zipFileToExtract As New ZipFile(QueryDownload, System.Text.Encoding.Default)
                 tmpDir1 = SystemPath & "\TempQueryDownload\"
-                insDir = ""
                 If System.IO.Directory.Exists(tmpDir1) = False Then
                     My.Computer.FileSystem.CreateDirectory(tmpDir1)
                 End If
@@ -232,11 +226,9 @@ Public Class publicLib
                 Next
             End Using
             '刪除壓縮檔
-            Dim DeleFileStr As String = ""
-            DeleFileStr = QueryDownload
             If System.IO.Directory.Exists(SystemPath & "\QueryDownload\") Then
-                If System.IO.File.Exists(DeleFileStr) Then
-                    My.Computer.FileSystem.DeleteFile(DeleFileStr)
+                If System.IO.File.Exists(QueryDownload) Then
+                    My.Computer.FileSystem.DeleteFile(QueryDownload)
                 End If
             End If
         End If
@@ -352,7 +344,7 @@ Public Class publicLib
         Dim neworderitemJson As String = JsonConvert.SerializeObject(DtaList)
 
         Dim objService As New CylaZa.LorradorWebService.LorradorWebServiceService()
-        objService.Timeout = -1
+        objService.Timeout = System.Threading.Timeout.Infinite
         objService.Url = GetRegistryWebServers()
 
         Dim ustr As String = ""
@@ -407,7 +399,7 @@ Public Class publicLib
         Dim allJson As String = JsonConvert.SerializeObject(DtaList)
 
         Dim objService As New CylaZa.LorradorWebService.LorradorWebServiceService()
-        objService.Timeout = -1
+        objService.Timeout = System.Threading.Timeout.Infinite
         objService.Url = GetRegistryWebServers()
 
         Dim ustr As String = ""
@@ -472,7 +464,7 @@ Public Class publicLib
 
         Dim objService As New CylaZa.LorradorWebService.LorradorWebServiceService()
 
-        objService.Timeout = -1
+        objService.Timeout = System.Threading.Timeout.Infinite
         objService.Url = GetRegistryWebServers()
 
         Dim ustr As String = ""
@@ -547,7 +539,7 @@ Public Class publicLib
 
             Dim objService As New CylaZa.LorradorWebService.LorradorWebServiceService()
 
-            objService.Timeout = -1
+            objService.Timeout = System.Threading.Timeout.Infinite
             objService.Url = GetRegistryWebServers()
 
             Dim ustr As String = ""
@@ -636,7 +628,6 @@ Public Class publicLib
                 End If
                 Dim sRet As String = ""
                 '壓縮透過zip
-                Dim Txt_Path As String = ""
 
                 '存檔
                 Dim FilePath As String = SystemPath & "\temp\" & sFileName
@@ -733,7 +724,6 @@ Public Class publicLib
                 End If
                 Dim sRet As String = ""
                 '壓縮透過zip
-                Dim Txt_Path As String = ""
 
                 '存檔
                 Dim FilePath As String = SystemPath & "\temp\" & sFileName
@@ -812,7 +802,6 @@ Public Class publicLib
                 End If
                 Dim sRet As String = ""
                 '壓縮透過zip
-                Dim Txt_Path As String = ""
 
                 '存檔
                 Dim FilePath As String = SystemPath & "\temp\" & sFileName
@@ -889,7 +878,6 @@ Public Class publicLib
                 End If
                 Dim sRet As String = ""
                 '壓縮透過zip
-                Dim Txt_Path As String = ""
 
                 '存檔
                 Dim FilePath As String = SystemPath & "\temp\" & sFileName
@@ -923,7 +911,6 @@ Public Class publicLib
     Public Function SetCLSVALUE_T_Json_Web(ByRef sDataView As DataView, ByRef PointList As List(Of Object), ByVal iCurrentRow As Integer) As Boolean
         Dim RetB As Boolean = True
         Try
-            Dim iITEM As Integer = 1
             For Each oRow As DataRow In sDataView.Table.Rows
                 '若有勾選
                 Dim clsWORKOBJ As New CLSVALUE_T
@@ -936,7 +923,6 @@ Public Class publicLib
 
                     PointList.Add(clsWORKOBJ)
                 End If
-                iITEM += 1
             Next
             Return RetB
         Catch ex As Exception
@@ -993,7 +979,6 @@ Public Class publicLib
                 End If
                 Dim sRet As String = ""
                 '壓縮透過zip
-                Dim Txt_Path As String = ""
 
                 '存檔
                 Dim FilePath As String = SystemPath & "\temp\" & sFileName
@@ -1084,7 +1069,7 @@ Public Class publicLib
             Dim allJson As String = JsonConvert.SerializeObject(DtaList)
 
             Dim objService As New CylaZa.LorradorWebService.LorradorWebServiceService()
-            objService.Timeout = -1
+            objService.Timeout = System.Threading.Timeout.Infinite
             objService.Url = GetRegistryWebServers()
 
             Dim ustr As String = ""
@@ -1262,9 +1247,8 @@ Public Class publicLib
                 zip1 = Nothing
                 nvm = Nothing
                 '上傳完 刪除temp中檔案
-                Dim DeleFileStr1 As String = SFILEPATHs
-                If System.IO.File.Exists(DeleFileStr1) Then
-                    My.Computer.FileSystem.DeleteFile(DeleFileStr1)
+                If System.IO.File.Exists(SFILEPATHs) Then
+                    My.Computer.FileSystem.DeleteFile(SFILEPATHs)
                 End If
             End Try
         Catch ex As Exception
