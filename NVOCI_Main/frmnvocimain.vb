@@ -741,8 +741,6 @@ Public Class frmnvocimain
     End Sub
 
     Private Sub Button6_Click(sender As Object, e As EventArgs) Handles Button6.Click
-        Dim sUrl As String = ""
-        sUrl = "http://" & cWorkLib.GetRegistryWebServersName & "/clsvalue/hidform"
-        cWorkLib.CallBrowser(sUrl)
+        cWorkLib.CallBrowser("http://" & cWorkLib.GetRegistryWebServersName & "/clsvalue/hidform")
     End Sub
 End Class
