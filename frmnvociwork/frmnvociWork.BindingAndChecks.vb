@@ -1,9 +1,6 @@
 Imports System.Data.OleDb   '存取Access的引用
 Imports GarbeVia.QueryWork
-Imports PelraRa.cWorkLib
-Imports MELSATOR.FMONEY
 Imports FastReport.Utils
-Imports NVOCI_Lib
 Imports System.Globalization
 
 Partial Public Class frmnvociWork

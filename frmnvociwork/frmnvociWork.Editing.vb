@@ -1,6 +1,5 @@
 Imports System.Web.HttpUtility
 Imports GarbeVia.QueryWork
-Imports GarbeVia.QueryClsvouch
 Imports GarbeVia.PrintQueryWork
 Imports GarbeVia.PrintQueryWorkDetails
 
