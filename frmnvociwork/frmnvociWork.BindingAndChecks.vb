@@ -181,43 +181,43 @@ Partial Public Class frmnvociWork
 
 #Region "Call TxtData To DataGridView"
     ''' <summary>
-    ''' iColumn is a position in MyDataView.Table.Rows. That is the table's own row order, not the
+    ''' iRow is a position in MyDataView.Table.Rows. That is the table's own row order, not the
     ''' order the view is sorted or filtered in.
     ''' </summary>
-    Public Sub Call_TxtToTableRows(ByVal iColumn As Integer)
+    Public Sub Call_TxtToTableRows(ByVal iRow As Integer)
         '具體實作傳值
-        MyDataView.Table.Rows(iColumn).Item("工程名稱") = EdtWORKNAME.Text
-        MyDataView.Table.Rows(iColumn).Item("工程地點") = EdtWORKAREA.Text
-        MyDataView.Table.Rows(iColumn).Item("定作人") = EdtP01_NAME.Text
-        MyDataView.Table.Rows(iColumn).Item("承造人") = EdtP04_NAME.Text
-        MyDataView.Table.Rows(iColumn).Item("建造執照中文") = EdtLICENSE_DESC.Text
-        MyDataView.Table.Rows(iColumn).Item("開工日期") = edtcommence_date.Text
-        MyDataView.Table.Rows(iColumn).Item("簽約日期") = edtsign_date.Text
+        MyDataView.Table.Rows(iRow).Item("工程名稱") = EdtWORKNAME.Text
+        MyDataView.Table.Rows(iRow).Item("工程地點") = EdtWORKAREA.Text
+        MyDataView.Table.Rows(iRow).Item("定作人") = EdtP01_NAME.Text
+        MyDataView.Table.Rows(iRow).Item("承造人") = EdtP04_NAME.Text
+        MyDataView.Table.Rows(iRow).Item("建造執照中文") = EdtLICENSE_DESC.Text
+        MyDataView.Table.Rows(iRow).Item("開工日期") = edtcommence_date.Text
+        MyDataView.Table.Rows(iRow).Item("簽約日期") = edtsign_date.Text
 
         ' The send status is copied from the hidden combo, while the completion state below comes
         ' from the visible combo.
-        MyDataView.Table.Rows(iColumn).Item("送件狀態") = EdtSENDEDc.Text
+        MyDataView.Table.Rows(iRow).Item("送件狀態") = EdtSENDEDc.Text
 
-        MyDataView.Table.Rows(iColumn).Item("預定竣工日期") = edtpre_complete_date.Text
-        MyDataView.Table.Rows(iColumn).Item("實際竣工日期") = EdtCOMPLETE_DATE.Text
-        MyDataView.Table.Rows(iColumn).Item("規定竣工期限") = EdtVALID_MONTH.Text
-        MyDataView.Table.Rows(iColumn).Item("契約金額") = edtmoney_a.Text
-        MyDataView.Table.Rows(iColumn).Item("非屬營造業營業範圍之承攬金額") = edtmoney_b.Text
-        MyDataView.Table.Rows(iColumn).Item("轉交金額") = edtmoney_c.Text
-        MyDataView.Table.Rows(iColumn).Item("已估驗金額") = edtmoney_d.Text
+        MyDataView.Table.Rows(iRow).Item("預定竣工日期") = edtpre_complete_date.Text
+        MyDataView.Table.Rows(iRow).Item("實際竣工日期") = EdtCOMPLETE_DATE.Text
+        MyDataView.Table.Rows(iRow).Item("規定竣工期限") = EdtVALID_MONTH.Text
+        MyDataView.Table.Rows(iRow).Item("契約金額") = edtmoney_a.Text
+        MyDataView.Table.Rows(iRow).Item("非屬營造業營業範圍之承攬金額") = edtmoney_b.Text
+        MyDataView.Table.Rows(iRow).Item("轉交金額") = edtmoney_c.Text
+        MyDataView.Table.Rows(iRow).Item("已估驗金額") = edtmoney_d.Text
 
-        MyDataView.Table.Rows(iColumn).Item("完工狀態") = CombFINISHED.Text
+        MyDataView.Table.Rows(iRow).Item("完工狀態") = CombFINISHED.Text
 
-        MyDataView.Table.Rows(iColumn).Item("工程完工總價") = EdtPRICE.Text
-        MyDataView.Table.Rows(iColumn).Item("使用執照中文") = EdtUSE_INDEX_KEY.Text
-        MyDataView.Table.Rows(iColumn).Item("案件編號") = EdtCASENO.Text
-        MyDataView.Table.Rows(iColumn).Item("異動次數") = EdtSEQNO.Text
-        MyDataView.Table.Rows(iColumn).Item("使用者帳號") = EdtWorkUSERID.Text
-        MyDataView.Table.Rows(iColumn).Item("增加預算金額") = EdtCLSYY.Text
-        MyDataView.Table.Rows(iColumn).Item("工程性質") = CombCLSNATURE.Text
-        MyDataView.Table.Rows(iColumn).Item("設計人") = EdtDESIGN_NAME.Text
-        MyDataView.Table.Rows(iColumn).Item("承攬工程手冊頁數") = EdtWORKPAGE.Text
-        MyDataView.Table.Rows(iColumn).Item("表之附冊別") = EdtWORKPAGE1.Text
+        MyDataView.Table.Rows(iRow).Item("工程完工總價") = EdtPRICE.Text
+        MyDataView.Table.Rows(iRow).Item("使用執照中文") = EdtUSE_INDEX_KEY.Text
+        MyDataView.Table.Rows(iRow).Item("案件編號") = EdtCASENO.Text
+        MyDataView.Table.Rows(iRow).Item("異動次數") = EdtSEQNO.Text
+        MyDataView.Table.Rows(iRow).Item("使用者帳號") = EdtWorkUSERID.Text
+        MyDataView.Table.Rows(iRow).Item("增加預算金額") = EdtCLSYY.Text
+        MyDataView.Table.Rows(iRow).Item("工程性質") = CombCLSNATURE.Text
+        MyDataView.Table.Rows(iRow).Item("設計人") = EdtDESIGN_NAME.Text
+        MyDataView.Table.Rows(iRow).Item("承攬工程手冊頁數") = EdtWORKPAGE.Text
+        MyDataView.Table.Rows(iRow).Item("表之附冊別") = EdtWORKPAGE1.Text
     End Sub
 #End Region
 
