@@ -492,7 +492,7 @@ Partial Public Class frmnvociWork
         If CheckWork_SENDED() = "0" And Checkclsworklist_t_YY() = "Y" Then
             Dim tmpStr As String
 
-            tmpStr = "請注意，資料刪除後將無法復原!" + ChrW(13) + ChrW(10) + "確定要刪除本筆資料嗎？"
+            tmpStr = "請注意，資料刪除後將無法復原!" + vbCrLf + "確定要刪除本筆資料嗎？"
             Select Case MessageBox.Show(tmpStr, "刪除資料", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                 Case Windows.Forms.DialogResult.Yes
 
