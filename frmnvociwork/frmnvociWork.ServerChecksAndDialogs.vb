@@ -38,9 +38,8 @@ Partial Public Class frmnvociWork
         MyDataView.Table.AcceptChanges()
     End Sub
     Public Function CheckWork_SENDED() As String
-        Dim retPmsg, RETURNSTR As String
+        Dim RETURNSTR As String
         RETURNSTR = ""
-        retPmsg = ""
         RETURNSTR = cWorkLib.SetJsonDataParam3Result("getCheckWork_SENDED", EdtCASENO.Text, EdtSEQNO.Text, EdtCLSUNI.Text, sstatus, smsg)
         If RETURNSTR.Equals("") Then
             RETURNSTR = "0"
