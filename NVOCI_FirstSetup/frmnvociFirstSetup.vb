@@ -377,7 +377,6 @@ Public Class frmnvociFirstSetup
     Public Function getCmbPASNO(ByVal cmbPAS As Integer) As String
 
 
-        Dim pasno = "I40"
         If cmbPAS = 0 Then
             Return "G00"
 
@@ -493,7 +492,7 @@ Public Class frmnvociFirstSetup
 
         End If
 
-        Return pasno
+        Return "I40"
     End Function
 
     Private Sub CheckBoxX1_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBoxX1.CheckedChanged
