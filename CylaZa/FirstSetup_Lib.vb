@@ -34,7 +34,7 @@ Public Class FirstSetup_Lib
             DtaList.Add(New JObject(New JProperty("param", sParam)))
         Next
         Dim objService As New LorradorWebService.LorradorWebServiceService()
-        objService.Timeout = -1
+        objService.Timeout = System.Threading.Timeout.Infinite
         objService.Url = "http://" & cRegistryLib.GetRegistryValue("WebService") & "/NVOCI/services/NvociWebService"
         Dim RetObj As JObject = JsonConvert.DeserializeObject(objService.sendJsonStr("NvociWebService", sFunctionName, DtaList.ToString(Formatting.None)))
         sstatus = RetObj("status").ToString()
